@@ -1,0 +1,35 @@
+Friend Class s1f15_proc
+
+  '-------------------------------------------{
+  Public Shared Sub s1f15(ByVal trid As UInteger, ByRef smsg As DshEngClass.DSHMSG)
+
+    formMain.fm.OutLog(" S1F15 : Offline Request" + vbCrLf)
+
+    Dim ac, ret As Integer
+    Dim clog As DshEngClass.DshSV
+
+    ac = 0                                                      'offline
+    clog = New DshEngClass.DshSV(8194)
+    ret = clog.set_value(ac)
+    If ret < 0 Then
+      formMain.fm.OutLog("  !! SV_ControlState change fail. ei=" + ret.ToString)
+    End If
+    clog.Dispose()
+
+    DshWpInfo.set_control_mode(ac)
+    If Not (DshWpInfo.wp_monitor Is Nothing) Then
+      Call WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, 3013, ac, 0)
+    End If
+
+    'reply
+    Dim rsp As DshEngClass.DshS1F16Response
+    Dim errcode As Integer
+
+    errcode = formAckSet.get_ack_data(0)
+    rsp = New DshEngClass.DshS1F16Response
+    rsp.response(trid, errcode)
+
+  End Sub
+  '-------------------------------------------}
+
+End Class
