@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 ''' Fixed-size FIFO ring of native pointers, guarded by syncObject. It owns what it holds: clear
 ''' frees each remaining pointer with FreeCoTaskMem, so items must be CoTaskMem allocations.
 ''' </summary>
-Public Class PrilavelList
+Public Class DshList
 
     Private size As Integer
     Private count As Integer = 0

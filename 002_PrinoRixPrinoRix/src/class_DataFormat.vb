@@ -3,7 +3,7 @@ Friend Class class_DataFormat
     ''' Applies the identifier formats only when fmt_index is 2. Any other index leaves the engine's
     ''' current formats unchanged, and the formats are logged in both cases.
     ''' </summary>
-    Public Shared Sub setup_data_format(fm As formMain, ByVal eng_class As PrilavelEngClass.PrilavelEngine, fmt_index As Integer)
+    Public Shared Sub setup_data_format(fm As formMain, ByVal eng_class As DshEngClass.DshEngine, fmt_index As Integer)
         If fmt_index = 2 Then
             ' Every identifier kind gets the same value 42, so all kinds share one format after
             ' this block.
@@ -24,7 +24,7 @@ Friend Class class_DataFormat
     ''' Logs each identifier kind's format code. Only 44 is labelled U4; every other code, including
     ''' an unexpected one, is labelled U2. The raw code follows the label, as in "U4 44".
     ''' </summary>
-    Private Shared Sub show_data_format(ByVal fm As formMain, ByVal eng_class As PrilavelEngClass.PrilavelEngine)
+    Private Shared Sub show_data_format(ByVal fm As formMain, ByVal eng_class As DshEngClass.DshEngine)
         Dim ty As Integer
         Dim ty_name As String = ""
         fm.OutLog("")

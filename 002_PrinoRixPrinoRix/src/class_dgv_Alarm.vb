@@ -32,8 +32,8 @@ Friend Class class_dgv_Alarm
     Private name_list() As String
     Private id_count As Integer = 0
 
-    Private al_class As New PrilavelEngClass.PrilavelAlarm
-    Private class_dgv As New PrilavelDgvLib.PrilavelDgv
+    Private al_class As New DshEngClass.DshAlarm
+    Private class_dgv As New DshDgvLib.DshDgv
     Private title As String = "Alarm - アラーム情報一覧表"
 
     Sub New(ByVal caller As System.Windows.Forms.Form, ByVal f_dgv As System.Windows.Forms.Form, ByVal dgv As System.Windows.Forms.DataGridView, ByVal v_index As Integer)
@@ -79,7 +79,7 @@ Friend Class class_dgv_Alarm
             For i As Integer = 0 To id_count - 1
                 ' Each alarm is opened by its ID, copied into the row and disposed before the next
                 ' one. Every alarm takes exactly one row, so j stays equal to i.
-                al_class = New PrilavelEngClass.PrilavelAlarm(id_list(i))
+                al_class = New DshEngClass.DshAlarm(id_list(i))
                 dt(0) = (i + 1).ToString
                 dt(CLM_NAME) = al_class.name
                 dt(CLM_ID) = (al_class.alid).ToString

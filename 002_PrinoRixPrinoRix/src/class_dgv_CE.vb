@@ -31,8 +31,8 @@ Friend Class class_dgv_CE
     Private name_list() As String
     Private id_count As Integer = 0
 
-    Private ce_class As New PrilavelEngClass.PrilavelCE
-    Private class_dgv As New PrilavelDgvLib.PrilavelDgv
+    Private ce_class As New DshEngClass.DshCE
+    Private class_dgv As New DshDgvLib.DshDgv
     Private title As String = "CE - 収集イベント一覧表"
 
     Sub New(ByVal caller As System.Windows.Forms.Form, ByVal f_dgv As System.Windows.Forms.Form, ByVal dgv As System.Windows.Forms.DataGridView, ByVal v_index As Integer)
@@ -56,7 +56,7 @@ Friend Class class_dgv_CE
         Else
             'CEの数にリンクレポートの数を加算する
             For i As Integer = 0 To id_count - 1
-                ce_class = New PrilavelEngClass.PrilavelCE(id_list(i))
+                ce_class = New DshEngClass.DshCE(id_list(i))
                 If (ce_class.rp_count > 1) Then
                     rcount = rcount + (ce_class.rp_count - 1)
                 End If
@@ -85,7 +85,7 @@ Friend Class class_dgv_CE
 
             Dim j As Integer = 0
             For i As Integer = 0 To id_count - 1
-                ce_class = New PrilavelEngClass.PrilavelCE(id_list(i))
+                ce_class = New DshEngClass.DshCE(id_list(i))
                 dt(0) = (i + 1).ToString
                 dt(CLM_NAME) = ce_class.name
                 dt(CLM_ID) = (ce_class.ceid).ToString

@@ -32,8 +32,8 @@ Friend Class class_dgv_Report
     Private name_list() As String
     Private id_count As Integer = 0
 
-    Private rp_class As New PrilavelEngClass.PrilavelReport
-    Private class_dgv As New PrilavelDgvLib.PrilavelDgv
+    Private rp_class As New DshEngClass.DshReport
+    Private class_dgv As New DshDgvLib.DshDgv
     Private title As String = "Report - レポート情報一覧表"
 
     Sub New(ByVal caller As System.Windows.Forms.Form, ByVal f_dgv As System.Windows.Forms.Form, ByVal dgv As System.Windows.Forms.DataGridView, ByVal v_index As Integer)
@@ -57,7 +57,7 @@ Friend Class class_dgv_Report
         Else
             'レポートの数に変数の数を加算する
             For i As Integer = 0 To id_count - 1
-                rp_class = New PrilavelEngClass.PrilavelReport(id_list(i))
+                rp_class = New DshEngClass.DshReport(id_list(i))
                 If (rp_class.v_count > 1) Then
                     rcount = rcount + (rp_class.v_count - 1)
                 End If
@@ -86,7 +86,7 @@ Friend Class class_dgv_Report
 
             Dim j As Integer = 0
             For i As Integer = 0 To id_count - 1
-                rp_class = New PrilavelEngClass.PrilavelReport(id_list(i))
+                rp_class = New DshEngClass.DshReport(id_list(i))
                 dt(0) = (i + 1).ToString
                 dt(CLM_NAME) = rp_class.name
                 dt(CLM_ID) = (rp_class.rpid).ToString

@@ -29,8 +29,8 @@ Friend Class class_dgv_v
     Private name_list() As String
     Private v_count As Integer = 0
 
-    Private v_class As New PrilavelEngClass.PrilavelV
-    Private class_dgv As New PrilavelDgvLib.PrilavelDgv
+    Private v_class As New DshEngClass.DshV
+    Private class_dgv As New DshDgvLib.DshDgv
     Private title() As String = {"EC - 装置定数一覧表", _
                                   "SV - 装置状態変数一覧表", _
                                   "DVVAL - 装置データ変数一覧表", _
@@ -77,20 +77,20 @@ Friend Class class_dgv_v
         If (v_count = 0) Then
             class_dgv.PutCellData(0, 0, "---")
         Else
-            Dim v_class As PrilavelEngClass.PrilavelV = Nothing
+            Dim v_class As DshEngClass.DshV = Nothing
             Dim dt() As String
             ReDim dt(N_CLM - 1)
             For i As Integer = 0 To v_count - 1
-                ' Every variable is read through PrilavelV by ID, whichever kind its ID came from,
+                ' Every variable is read through DshV by ID, whichever kind its ID came from,
                 ' and is disposed once its row is written.
-                v_class = New PrilavelEngClass.PrilavelV(id_list(i))
+                v_class = New DshEngClass.DshV(id_list(i))
                 dt(0) = (i + 1).ToString
                 dt(CLM_NAME) = v_class.name
                 dt(CLM_ID) = (v_class.id).ToString
                 ' The format code is shown by name and also decides how the value pointer is
                 ' turned into text on the next line.
-                dt(CLM_FMT) = PrilavelEngClass.HSMS.get_ic_name(v_class.format)
-                dt(CLM_VAL) = PrilavelEngClass.PrilavelLib.ptr_to_string(v_class.value, v_class.format)
+                dt(CLM_FMT) = DshEngClass.HSMS.get_ic_name(v_class.format)
+                dt(CLM_VAL) = DshEngClass.DshLib.ptr_to_string(v_class.value, v_class.format)
                 ' Each variable takes exactly one row, so the loop index doubles as the row index.
                 class_dgv.PutRowData(i, dt)
                 v_class.Dispose()
@@ -109,7 +109,7 @@ Friend Class class_dgv_v
         ' v_index outside 0 to 3, the arrays and v_count keep their previous values.
         Select Case v_index
             Case 0
-                Dim ec_class As New PrilavelEngClass.PrilavelEC
+                Dim ec_class As New DshEngClass.DshEC
                 v_count = ec_class.id_count
                 If (v_count > 0) Then
                     ReDim id_list(v_count - 1)
@@ -117,7 +117,7 @@ Friend Class class_dgv_v
                     ec_class.get_id_list(id_list, name_list, v_count)
                 End If
             Case 1
-                Dim sv_class As New PrilavelEngClass.PrilavelSV
+                Dim sv_class As New DshEngClass.DshSV
                 v_count = sv_class.id_count
                 If (v_count > 0) Then
                     ReDim id_list(v_count - 1)
@@ -125,7 +125,7 @@ Friend Class class_dgv_v
                     sv_class.get_id_list(id_list, name_list, v_count)
                 End If
             Case 2
-                Dim dvval_class As New PrilavelEngClass.PrilavelDV
+                Dim dvval_class As New DshEngClass.DshDV
                 v_count = dvval_class.id_count
                 If (v_count > 0) Then
                     ReDim id_list(v_count - 1)
@@ -133,7 +133,7 @@ Friend Class class_dgv_v
                     dvval_class.get_id_list(id_list, name_list, v_count)
                 End If
             Case 3
-                Dim v_class As New PrilavelEngClass.PrilavelV
+                Dim v_class As New DshEngClass.DshV
                 v_count = v_class.id_count
                 If (v_count > 0) Then
                     ReDim id_list(v_count - 1)

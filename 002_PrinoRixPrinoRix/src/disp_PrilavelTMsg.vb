@@ -1,25 +1,25 @@
-Friend Class disp_PrilavelTMsg
+Friend Class disp_DshTMsg
 
     ''' <summary>
     ''' Every log call ends its line with CRLF.
     ''' </summary>
     Private Shared Sub OutLog(ByVal str As String)
-        PrilavelLog.log(str & vbCrLf)
+        DshLog.log(str & vbCrLf)
     End Sub
 
-    'void disp_PrilavelTermMsg(PrilavelTermMsg *info)
-    Public Shared Sub disp_PrilavelTermMsg(ByRef info As PrilavelEngClass.PrilavelTermMsg)
-        OutLog("----- PrilavelTermMsg Class Information -----")
+    'void disp_DshTermMsg(DshTermMsg *info)
+    Public Shared Sub disp_DshTermMsg(ByRef info As DshEngClass.DshTermMsg)
+        OutLog("----- DshTermMsg Class Information -----")
         OutLog("    tid   = " & info.tid.ToString)
         OutLog("    text  = " & Convert.ToString(info.text))
         OutLog("")
     End Sub
 
-    'void disp_PrilavelTermMultiMsg(PrilavelTermMultiMsg *info)
-    Public Shared Sub disp_PrilavelTermMultiMsg(ByRef info As PrilavelEngClass.PrilavelTermMultiMsg)
+    'void disp_DshTermMultiMsg(DshTermMultiMsg *info)
+    Public Shared Sub disp_DshTermMultiMsg(ByRef info As DshEngClass.DshTermMultiMsg)
         Dim i As Integer
 
-        OutLog("----- PrilavelTermMultiMsg Class Information -----")
+        OutLog("----- DshTermMultiMsg Class Information -----")
         OutLog("    tid   = " & info.tid.ToString)
         OutLog("    count = " & info.count.ToString)
 

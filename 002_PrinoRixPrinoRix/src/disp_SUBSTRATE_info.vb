@@ -1,4 +1,4 @@
-Imports Eng4Class64
+Imports DshEngClass
 
 ''' <summary>
 ''' Logging helpers for substrate state and location history.

@@ -1,4 +1,4 @@
-Imports Eng4Class64
+Imports DshEngClass
 
 ''' <summary>
 ''' Recipe logging helpers. Each method writes a header line, one line per field, and usually ends

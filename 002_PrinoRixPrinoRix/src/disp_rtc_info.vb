@@ -1,6 +1,6 @@
 Imports System.Runtime.InteropServices
 Imports System.text.Encoding
-Imports Eng4Class64
+Imports DshEngClass
 
 Friend Class disp_rtc_info
 

@@ -1,6 +1,6 @@
 Imports System.Runtime.InteropServices
 Imports System.Text.Encoding
-Imports Eng4Class64
+Imports DshEngClass
 
 Friend Class disp_s14f19
 

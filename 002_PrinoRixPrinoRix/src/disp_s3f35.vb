@@ -1,6 +1,6 @@
 Imports System.Runtime.InteropServices
 Imports System.Text.Encoding
-Imports Eng4Class64
+Imports DshEngClass
 
 ''' <summary>
 ''' Logging helpers for S3F35 reticle pod transfer jobs and their S3F36 replies.

@@ -1,4 +1,4 @@
-Imports Eng4Class64
+Imports DshEngClass
 
 Friend Class disp_spool
 

@@ -1,7 +1,7 @@
 Imports System.Threading
 Imports System.Runtime.InteropServices
 Imports System.Security.Permissions
-Imports PrilavelEngClass
+Imports DshEngClass
 
 Public Class formAL
 	Public Shared fm As formMain
@@ -15,16 +15,16 @@ Public Class formAL
 	''' Kept in a shared field so the same delegate instance is passed on every non-blocking send
 	''' and stays referenced.
 	''' </summary>
-	Private Shared cback_s5f1 As PrilavelCallback.callback_s5f1 = AddressOf callback_NotifyAlarm
+	Private Shared cback_s5f1 As DshCallback.callback_s5f1 = AddressOf callback_NotifyAlarm
 	Private Shared al_flag As Integer = 0
 
-	Private obj_info As PrilavelAlarm
+	Private obj_info As DshAlarm
 	Private id_count As Integer
 	Private Const MAX_ID As Integer = 256
 	Private id_list(MAX_ID - 1) As UInteger
 	Private name_list(MAX_ID - 1) As String
 	Private f_dgv As formDgv = Nothing
-	Private disp_PrilavelTMsg As disp_PrilavelTMsg = Nothing
+	Private disp_DshTMsg As disp_DshTMsg = Nothing
 
 	Public Sub New()
 		MyBase.New()
@@ -44,7 +44,7 @@ Public Class formAL
 		Me.Left = fm.Left + fm.Width
 		cbOnOff.SelectedIndex = 1
 
-		obj_info = New PrilavelAlarm(0)
+		obj_info = New DshAlarm(0)
 		' Fills at most MAX_ID entries and returns how many were filled.
 		id_count = obj_info.get_id_list(id_list, name_list, MAX_ID)
 		cbTarget.SelectedIndex = 0
@@ -75,7 +75,7 @@ Public Class formAL
 	End Sub
 
 	Private Sub OutLog(str As String)
-		PrilavelLog.log(str & vbCrLf)
+		DshLog.log(str & vbCrLf)
 	End Sub
 
 	Private Function get_id() As UInteger
@@ -99,14 +99,14 @@ Public Class formAL
 		id_count = obj_info.get_id_list(id_list, name_list, MAX_ID)
 		OutLog("----- ALID List -----")
 		For i As Integer = 0 To id_count - 1
-			OutLog("   " & PrilavelLib.LeftPad(i.ToString(), 3) & ". = " & PrilavelLib.LeftPad(id_list(i).ToString(), 5) & " " & name_list(i) & vbCrLf)
+			OutLog("   " & DshLib.LeftPad(i.ToString(), 3) & ". = " & DshLib.LeftPad(id_list(i).ToString(), 5) & " " & name_list(i) & vbCrLf)
 		Next
 	End Sub
 
 	Private Sub btnName_Click(sender As Object, e As EventArgs) Handles btnName.Click
 		Dim alid As UInteger
 		alid = get_id()
-		OutLog(" id=" & PrilavelLib.LeftPad(alid.ToString(), 5) & "  name = " & Convert.ToString(obj_info.name))
+		OutLog(" id=" & DshLib.LeftPad(alid.ToString(), 5) & "  name = " & Convert.ToString(obj_info.name))
 	End Sub
 
 	Private Sub btnSetEnable_Click(sender As Object, e As EventArgs) Handles btnSetEnable.Click
@@ -152,7 +152,7 @@ Public Class formAL
 		If obj_info.ce_on = UInteger.MaxValue Then
 			OutLog("    ceon = (none)")
 		Else
-			OutLog("    ceon  = " & PrilavelLib.LeftPad(obj_info.ce_on.ToString(), 5))
+			OutLog("    ceon  = " & DshLib.LeftPad(obj_info.ce_on.ToString(), 5))
 		End If
 	End Sub
 
@@ -161,7 +161,7 @@ Public Class formAL
 		If obj_info.ce_off = UInteger.MaxValue Then
 			OutLog("    ceoff = (none)")
 		Else
-			OutLog("    ceoff = " & PrilavelLib.LeftPad(obj_info.ce_off.ToString(), 5))
+			OutLog("    ceoff = " & DshLib.LeftPad(obj_info.ce_off.ToString(), 5))
 		End If
 	End Sub
 
@@ -180,16 +180,16 @@ Public Class formAL
 			t = New Thread(AddressOf s5f1_thread)
 			t.Start()
 		Else	' 非ブロック
-			Dim obj_s5f1 As New PrilavelS5F1Send(alid)
+			Dim obj_s5f1 As New DshS5F1Send(alid)
 			ei = obj_s5f1.send(al_flag, cback_s5f1, 501)
 			OutLog("  send_s5f1() alid  = " & alid.ToString() & "  " & name_list(cbAlid.SelectedIndex))
 			OutLog("    ei = " & ei.ToString())
-			If PrilavelWpInfo.wp_monitor IsNot Nothing Then
-				Dim obj_info As New PrilavelAlarm(alid)
+			If DshWpInfo.wp_monitor IsNot Nothing Then
+				Dim obj_info As New DshAlarm(alid)
 				' The ANSI copy is freed as soon as SendMessage returns, so the receiver must copy
 				' the text while handling message 3016.
 				Dim wp_altx As IntPtr = Marshal.StringToCoTaskMemAnsi(obj_info.altx)
-				WinAPI.SendMessage(PrilavelWpInfo.wp_monitor.Handle, 3016, wp_altx, 0)
+				WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, 3016, wp_altx, 0)
 				Marshal.FreeCoTaskMem(wp_altx)
 			End If
 			obj_s5f1.Dispose()
@@ -199,8 +199,8 @@ Public Class formAL
 	Private Shared alid As UInteger
 	Private Sub s5f1_thread()
 		Dim ei As Integer
-		Dim obj_info As New PrilavelAlarm(alid)
-		Dim obj_s5f1 As New PrilavelS5F1Send()
+		Dim obj_info As New DshAlarm(alid)
+		Dim obj_s5f1 As New DshS5F1Send()
 
 		ei = obj_s5f1.send_wait(alid, al_flag)
 		OutLog("  S5F1 send_wait() alid=" & alid.ToString() & "  " & obj_info.name)
@@ -279,11 +279,11 @@ Public Class formAL
 	End Sub
 
 	''' <summary>
-	''' Uses its own PrilavelAlarm because it is shared and runs from the worker thread or the
+	''' Uses its own DshAlarm because it is shared and runs from the worker thread or the
 	''' callback, not through the form's obj_info.
 	''' </summary>
 	Private Shared Sub disp_send_result(ByVal alid As UInteger)
-		Dim obj_info As New PrilavelAlarm()
+		Dim obj_info As New DshAlarm()
 		obj_info.set_alid(alid)
 		fm.OutLog("    alid = " & alid.ToString() & "  " & obj_info.name & vbCrLf)
 		fm.OutLog("    alcd = " & obj_info.alcd.ToString() & " altx = " & obj_info.altx)

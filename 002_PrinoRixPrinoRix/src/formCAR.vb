@@ -1,5 +1,5 @@
 ''' <summary>
-''' Test form for carrier records: edits one PrilavelCar in memory, reads and writes it through the
+''' Test form for carrier records: edits one DshCar in memory, reads and writes it through the
 ''' engine, and logs each result.
 ''' </summary>
 Public Class formCAR
@@ -15,7 +15,7 @@ Public Class formCAR
     Private id_list(MAX_ID) As String
     Private name_list(MAX_ID) As String
 
-    Private obj_info As PrilavelEngClass.PrilavelCar
+    Private obj_info As DshEngClass.DshCar
 
     Private Const MAX_SLOT As Integer = 25
 
@@ -33,7 +33,7 @@ Public Class formCAR
 
         ' A placeholder record exists from the start, so the Dispose call on closing and the get
         ' call in refresh_val always have an object.
-        Me.obj_info = New PrilavelEngClass.PrilavelCar(" ")
+        Me.obj_info = New DshEngClass.DshCar(" ")
 
         ' Must run before setup_list, because selecting an entry there fires refresh_val, which
         ' writes into the slot boxes built here.
@@ -75,11 +75,11 @@ Public Class formCAR
 
 
     Private Sub OutLog(ByVal str As String)
-        PrilavelLog.log(str & vbCrLf)
+        DshLog.log(str & vbCrLf)
     End Sub
 
     Public Sub disp_obj_info()
-        disp_car_info.disp_PrilavelCar(Me.obj_info)
+        disp_car_info.disp_DshCar(Me.obj_info)
         ' Writes a bare line break to separate this output from the next.
         OutLog("")
     End Sub
@@ -110,7 +110,7 @@ Public Class formCAR
         Me.id_count = obj_info.get_id_list(Me.id_list, Me.name_list, MAX_ID)
         Me.OutLog(" GetList() id_count = " & id_count.ToString)
         For i As Integer = 0 To id_count - 1
-            Me.OutLog(" " & PrilavelEngClass.PrilavelLib.LeftPad(i.ToString, 3) & ". = " & id_list(i) & vbCrLf)
+            Me.OutLog(" " & DshEngClass.DshLib.LeftPad(i.ToString, 3) & ". = " & id_list(i) & vbCrLf)
         Next
 
         setup_list()
@@ -122,7 +122,7 @@ Public Class formCAR
 
         ' The record is built fresh under the combo text, so values from an earlier get do not
         ' carry over.
-        Me.obj_info = New PrilavelEngClass.PrilavelCar(cbId.Text)
+        Me.obj_info = New DshEngClass.DshCar(cbId.Text)
 
         ret = setup_car_info()
         ' setup_car_info only returns 0. Non-numeric input raises an exception from
@@ -270,9 +270,9 @@ Public Class formCAR
 
         ' Every slot gets its own ID but the same SubstId, Mid and location text.
         For i As Integer = 0 To slot_count - 1
-            Dim slot As PrilavelEngClass.PrilavelCarSlot
+            Dim slot As DshEngClass.DshCarSlot
 
-            slot = New PrilavelEngClass.PrilavelCarSlot(car_slot_id(i), txtSubstid.Text, txtMid.Text, txtLocation.Text)
+            slot = New DshEngClass.DshCarSlot(car_slot_id(i), txtSubstid.Text, txtMid.Text, txtLocation.Text)
             obj_info.add(slot)
         Next
 
@@ -353,7 +353,7 @@ Public Class formCAR
         disp_info(obj_info)
     End Sub
 
-    Public Sub disp_info(ByVal info As PrilavelEngClass.PrilavelCar)
+    Public Sub disp_info(ByVal info As DshEngClass.DshCar)
         txtUsage.Text = info.usage
         txtIdStatus.Text = info.id_status.ToString
         txtAccStatus.Text = info.acc_status.ToString

@@ -1,11 +1,11 @@
-Imports PrilavelEngClass.PrilavelLib
-Imports PrilavelEngClass.eng_lib
-Imports PrilavelDgvLib
+Imports DshEngClass.DshLib
+Imports DshEngClass.eng_lib
+Imports DshDgvLib
 
 Public Partial Class formCE
     Inherits System.Windows.Forms.Form
 
-    Private fm As PrinoRix.PrinoRix.formMain
+    Private fm As Global.PrinoRix.PrinoRix.formMain
     Private id_count As Integer
     ''' <summary>
     ''' id_list and name_list are parallel arrays. Entries 0 to id_count - 1 are valid, and the
@@ -14,7 +14,7 @@ Public Partial Class formCE
     Private Const MAX_ID As Integer = 512
     Private id_list(MAX_ID - 1) As UInteger
     Private name_list(MAX_ID - 1) As String
-    Private obj_info As PrilavelEngClass.PrilavelCE
+    Private obj_info As DshEngClass.DshCE
     Public Shared f_CE As formCE
     Private Shared ceid As UInteger
     Public Shared disp_ce_mode As Integer = 1
@@ -22,7 +22,7 @@ Public Partial Class formCE
     ''' The delegate is kept in a Shared field, so every non-blocking send passes the same
     ''' long-lived instance rather than a new one per call.
     ''' </summary>
-    Private Shared cback_s6f11 As New PrilavelEngClass.PrilavelCallback.callback_s6f11(AddressOf callback_NotifyEvent)
+    Private Shared cback_s6f11 As New DshEngClass.DshCallback.callback_s6f11(AddressOf callback_NotifyEvent)
     ''' <summary>
     ''' A value of 1 means continuous sending is on. While it is 1, each successful send also posts
     ''' 3006 to move to the next ceid.
@@ -40,7 +40,7 @@ Public Partial Class formCE
     Private Shared t As System.Threading.Thread
     Private f_dgv As formDgv = Nothing
     Public Shared h_CE As System.IntPtr
-    Dim disp_PrilavelTMsg As PrinoRix.PrinoRix.disp_PrilavelTMsg = Nothing
+    Dim disp_DshTMsg As Global.PrinoRix.PrinoRix.disp_DshTMsg = Nothing
 
     Public Sub New()
         ' デザイナのサポートに必要な呼び出しです。
@@ -60,7 +60,7 @@ Public Partial Class formCE
         cbOnOff.SelectedIndex = 1
         cbOrder.SelectedIndex = 0
 
-        obj_info = New PrilavelEngClass.PrilavelCE(0)
+        obj_info = New DshEngClass.DshCE(0)
         setup_list()
         cbTarget.SelectedIndex = 0
         cbCeDisp.SelectedIndex = 1
@@ -212,14 +212,14 @@ Public Partial Class formCE
     '----------------------------------------------
     Private Sub btnGetContent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetContent.Click
         Dim id As UInteger
-        Dim info As PrilavelEngClass.PrilavelCeContent
+        Dim info As DshEngClass.DshCeContent
         Dim ei As Integer
         id = get_id()
-        info = New PrilavelEngClass.PrilavelCeContent()
+        info = New DshEngClass.DshCeContent()
         ei = obj_info.get_content(info)
         OutLog("  get_content() ei=" + ei.ToString())
         If (ei = 0) Then
-            disp_ce_info.disp_PrilavelCeContent(info)
+            disp_ce_info.disp_DshCeContent(info)
         End If
         info.Dispose()
     End Sub
@@ -240,8 +240,8 @@ Public Partial Class formCE
             t.Start()
         Else
             '--------非ブロックモデルの場合----
-            Dim objS6f11 As PrilavelEngClass.PrilavelS6F11Send
-            objS6f11 = New PrilavelEngClass.PrilavelS6F11Send(ceid)
+            Dim objS6f11 As DshEngClass.DshS6F11Send
+            objS6f11 = New DshEngClass.DshS6F11Send(ceid)
             ei = objS6f11.send(cback_s6f11, 611UI)
             OutLog("  send_s6f11() ceid  = " + ceid.ToString() + "  " + _
                     name_list(cbCeid.SelectedIndex))
@@ -251,13 +251,13 @@ Public Partial Class formCE
     End Sub
 
     Private Sub s6f11_thread()
-        Dim obj_ce As PrilavelEngClass.PrilavelCE
+        Dim obj_ce As DshEngClass.DshCE
         Dim ei As Integer
-        Dim objS6f11 As PrilavelEngClass.PrilavelS6F11Send
-        ' This uses its own PrilavelCE instead of obj_info, so the ceid selected in obj_info by
+        Dim objS6f11 As DshEngClass.DshS6F11Send
+        ' This uses its own DshCE instead of obj_info, so the ceid selected in obj_info by
         ' the UI is left unchanged.
-        obj_ce = New PrilavelEngClass.PrilavelCE(ceid)
-        objS6f11 = New PrilavelEngClass.PrilavelS6F11Send(ceid)
+        obj_ce = New DshEngClass.DshCE(ceid)
+        objS6f11 = New DshEngClass.DshS6F11Send(ceid)
         ei = objS6f11.send_wait(ceid)
         OutLog("  S6F11 send_wait() ceid =" + ceid.ToString() + "  " + obj_ce.name)
         OutLog("    ei = " + ei.ToString())
@@ -333,19 +333,19 @@ Public Partial Class formCE
 
     '-------------------------------------------------
     Private Shared Sub disp_send_result(ByVal ceid As UInteger)
-        Dim obj As PrilavelEngClass.PrilavelCE
-        obj = New PrilavelEngClass.PrilavelCE()
+        Dim obj As DshEngClass.DshCE
+        obj = New DshEngClass.DshCE()
         obj.set_ceid(ceid)
         OutLog("    ceid = " + ceid.ToString() + "  " + obj.name + vbCrLf)
         ' disp_ce_mode equals cbCeDisp's index, so 1 (detailed) also prints the content and 0
         ' prints only the name.
         If (disp_ce_mode = 1) Then
-            Dim info As PrilavelEngClass.PrilavelCeContent
+            Dim info As DshEngClass.DshCeContent
             Dim ei As Integer
-            info = New PrilavelEngClass.PrilavelCeContent()
+            info = New DshEngClass.DshCeContent()
             ei = obj.get_content(info)
             If (ei = 0) Then
-                disp_ce_info.disp_PrilavelCeContent(info)
+                disp_ce_info.disp_DshCeContent(info)
             End If
             info.Dispose()
         End If

@@ -1,5 +1,5 @@
 Imports DshEngClass
-Imports DshLib
+Imports DshEngClass.DshLib
 Partial Public Class formDV
 
   Dim fm As formMain

@@ -1,4 +1,4 @@
-Imports PrilavelEngClass
+Imports DshEngClass
 
 Public Class formEC
     Dim fm As formMain
@@ -6,7 +6,7 @@ Public Class formEC
     Const MAX_ID As Integer = 256
     Dim id_list(MAX_ID - 1) As UInt32
     Dim name_list(MAX_ID - 1) As String
-    Dim ec_class As PrilavelEc
+    Dim ec_class As DshEc
 
     Public Const UNDEFID As Integer = -1
 
@@ -20,7 +20,7 @@ Public Class formEC
         Me.Top = 0
         ' Places this form right next to the main form, at the top of the screen.
         Me.Left = fm.Left + fm.Width
-        ec_class = New PrilavelEngClass.PrilavelEC
+        ec_class = New DshEngClass.DshEC
         id_count = ec_class.get_id_list(id_list, name_list, MAX_ID)
         cbId.Items.Clear()
         If id_count > 0 Then
@@ -60,7 +60,7 @@ Public Class formEC
     End Sub
 
     Private Sub OutLog(ByVal str As String)
-        PrilavelLog.log(str + vbCrLf)
+        DshLog.log(str + vbCrLf)
     End Sub
 
     ''' <summary>
@@ -96,8 +96,8 @@ Public Class formEC
         n = ec_class.get_id_list(id_list, name_list, MAX_ID)
 
         For i = 0 To n - 1
-            OutLog("    " + PrilavelLib.LeftPad(i.ToString, 3) + _
-                                      ". = " + PrilavelLib.LeftPad(id_list(i).ToString, 5) + _
+            OutLog("    " + DshLib.LeftPad(i.ToString, 3) + _
+                                      ". = " + DshLib.LeftPad(id_list(i).ToString, 5) + _
                                       " " + name_list(i) + vbCrLf)
         Next
 
@@ -111,7 +111,7 @@ Public Class formEC
         Dim id As UInt32
 
         id = get_id()
-        disp_v_info.disp_PrilavelEC(ec_class)
+        disp_v_info.disp_DshEC(ec_class)
 
     End Sub
 
@@ -146,7 +146,7 @@ Public Class formEC
         str = txtVal.Text
         ' StringToFormatData returns unmanaged memory owned by this handler. It is released with
         ' FreeCoTaskMem only after set_value has used it.
-        p = PrilavelEngClass.PrilavelLib.StringToFormatData(str, _
+        p = DshEngClass.DshLib.StringToFormatData(str, _
                                                   ec_class.format)
         If ec_class.set_value(p) < 0 Then
             OutLog(" !! set error")
@@ -170,7 +170,7 @@ Public Class formEC
             Exit Sub
         End If
 
-        str = PrilavelEngClass.PrilavelLib.ptr_to_string(ec_class.value, _
+        str = DshEngClass.DshLib.ptr_to_string(ec_class.value, _
                                                ec_class.format)
         OutLog("    value = " + str)
         ' A positive list_vcount means the value is a list, so its linked variables are listed as
@@ -298,7 +298,7 @@ Public Class formEC
             Exit Sub
         End If
 
-        str = PrilavelEngClass.PrilavelLib.ptr_to_string(ec_class.nominal, _
+        str = DshEngClass.DshLib.ptr_to_string(ec_class.nominal, _
                                                ec_class.format)
         OutLog("    nominal = " + str)
 
@@ -318,7 +318,7 @@ Public Class formEC
             Exit Sub
         End If
 
-        str = PrilavelEngClass.PrilavelLib.ptr_to_string(ec_class.min_value, _
+        str = DshEngClass.DshLib.ptr_to_string(ec_class.min_value, _
                                                ec_class.format)
         OutLog("    min = " + str)
 
@@ -337,7 +337,7 @@ Public Class formEC
             Exit Sub
         End If
 
-        str = PrilavelEngClass.PrilavelLib.ptr_to_string(ec_class.max_value, _
+        str = DshEngClass.DshLib.ptr_to_string(ec_class.max_value, _
                                                ec_class.format)
         OutLog("    max = " + str)
 
@@ -356,7 +356,7 @@ Public Class formEC
         End If
 
         OutLog("    vname = " + ec_class.name)
-        OutLog("    fmt = " + PrilavelEngClass.HSMS.get_ic_name(ec_class.format))
+        OutLog("    fmt = " + DshEngClass.HSMS.get_ic_name(ec_class.format))
 
 
     End Sub
@@ -389,7 +389,7 @@ Public Class formEC
         End If
 
         str = txtVal.Text
-        p = PrilavelEngClass.PrilavelLib.StringToFormatData(str, _
+        p = DshEngClass.DshLib.StringToFormatData(str, _
                                                   ec_class.format)
         ' check_value codes: 0 means within limits, -2 below min, -3 above max. Any other value is
         ' logged as an ID error.
@@ -437,7 +437,7 @@ Public Class formEC
         ' When the ID is invalid, the text box keeps its previous contents.
         If id = UNDEFID Then : Exit Sub : End If
 
-        txtVal.Text = PrilavelEngClass.PrilavelLib.ptr_to_string(ec_class.value, ec_class.format)
+        txtVal.Text = DshEngClass.DshLib.ptr_to_string(ec_class.value, ec_class.format)
     End Sub
 
     <Security.Permissions.PermissionSet(Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
@@ -478,6 +478,6 @@ Public Class formEC
         End If
     End Sub
 
-    Private disp_PrilavelTMsg As disp_PrilavelTMsg = Nothing
+    Private disp_DshTMsg As disp_DshTMsg = Nothing
 
 End Class

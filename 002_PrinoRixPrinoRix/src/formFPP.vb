@@ -6,12 +6,12 @@ Partial Public Class formFPP
     Private Const MAX_ID As Integer = 256
     Private id_list() As String = New String(MAX_ID - 1) {}
     Private name_list() As String = New String(MAX_ID - 1) {}
-    Private fpp_class As PrilavelEngClass.PrilavelFPP
+    Private fpp_class As DshEngClass.DshFPP
     ''' <summary>
     ''' Reply buffer for S7F25. In non-block mode the callback receives it and disposes it. In block
     ''' mode this method disposes it, but only when the send returns 0.
     ''' </summary>
-    Private Shared fpp_rsp As PrilavelEngClass.PrilavelFPP
+    Private Shared fpp_rsp As DshEngClass.DshFPP
     ''' <summary>
     ''' Shared so the same variable is handed to both send and send_wait for S7F23.
     ''' </summary>
@@ -20,8 +20,8 @@ Partial Public Class formFPP
     ''' Kept in Shared fields so the delegates stay referenced between a non-block send and its
     ''' later callback.
     ''' </summary>
-    Private Shared cback_s7f23 As PrilavelEngClass.PrilavelCallback.callback_s7f23 = AddressOf callback_S7F23
-    Private Shared cback_s7f25 As PrilavelEngClass.PrilavelCallback.callback_s7f25 = AddressOf callback_S7F25
+    Private Shared cback_s7f23 As DshEngClass.DshCallback.callback_s7f23 = AddressOf callback_S7F23
+    Private Shared cback_s7f25 As DshEngClass.DshCallback.callback_s7f25 = AddressOf callback_S7F25
 
     ' ----- form open / close -----
     Private Sub formFPP_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -29,7 +29,7 @@ Partial Public Class formFPP
         fm = formMain.fm
         ' Opens at the top of the screen, just right of the main window.
         Me.Left = fm.Left + fm.Width
-        fpp_class = New PrilavelEngClass.PrilavelFPP(" ")
+        fpp_class = New DshEngClass.DshFPP(" ")
 
         setup_list()
         cbBlock.SelectedIndex = 0 'non-block mode
@@ -67,7 +67,7 @@ Partial Public Class formFPP
         formMain.fm.OutLog(str + vbCrLf)
     End Sub
     Private Sub disp_fpp_class()
-        disp_fpp_info.disp_PrilavelFPP(fpp_class)
+        disp_fpp_info.disp_DshFPP(fpp_class)
         OutLog("")
     End Sub
 
@@ -75,7 +75,7 @@ Partial Public Class formFPP
     Private Sub btnAlloc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAlloc.Click
         Dim ret As Integer
         Dim text As String = ""
-        ret = PrilavelFormLib.Dlg.DlgBox("Allocate FPPID ", "AllocateするFPPIDを入力してください。", "FPPID001", text)
+        ret = dlg_id.DlgBox("Allocate FPPID ", "AllocateするFPPIDを入力してください。", "FPPID001", text)
         If (ret = 0) Then
             ret = fpp_class.alloc_id(text)
             OutLog("  fpp_class.alloc_id() ei = " + ret.ToString())
@@ -102,7 +102,7 @@ Partial Public Class formFPP
             Dim i As Integer
             For i = 0 To id_count - 1
                 ' MAX_ID is 256, so indexes run from 0 to 255 and always fit the 3-character pad.
-                OutLog("   " + PrilavelEngClass.PrilavelLib.LeftPad(i.ToString(), 3) + ". = " + id_list(i) + vbCrLf)
+                OutLog("   " + DshEngClass.DshLib.LeftPad(i.ToString(), 3) + ". = " + id_list(i) + vbCrLf)
             Next i
             setup_list()
         End If
@@ -183,7 +183,7 @@ Partial Public Class formFPP
             Return
         End If
 
-        Dim s7f As New PrilavelEngClass.PrilavelS7F23Send(fpp_class)
+        Dim s7f As New DshEngClass.DshS7F23Send(fpp_class)
 
         'sample send "S7,F23, S7U4, W ackc7"
         '   S9,F5          'error
@@ -222,9 +222,9 @@ Partial Public Class formFPP
             Return
         End If
 
-        Dim s7f As New PrilavelEngClass.PrilavelS7F25Send(id)
+        Dim s7f As New DshEngClass.DshS7F25Send(id)
         'fpp_rsp is class buffer
-        fpp_rsp = New PrilavelEngClass.PrilavelFPP()
+        fpp_rsp = New DshEngClass.DshFPP()
 
         'sample send "S7,F25 S2F16"
         '   S7,F16    'error
@@ -238,7 +238,7 @@ Partial Public Class formFPP
             OutLog("  S7F25 send_wait(block mode) ei=" + ei.ToString())
             If (0 = ei) Then
                 '   ack
-                disp_fpp_info.disp_PrilavelFPP(fpp_rsp)
+                disp_fpp_info.disp_DshFPP(fpp_rsp)
                 OutLog("")
                 fpp_rsp.Dispose()
             End If
@@ -248,11 +248,11 @@ Partial Public Class formFPP
     End Sub
 
     'callback
-    Private Shared Function callback_S7F25(ByVal end_status As Integer, ByRef info As PrilavelEngClass.PrilavelFPP, ByVal upara As UInt32) As Integer
+    Private Shared Function callback_S7F25(ByVal end_status As Integer, ByRef info As DshEngClass.DshFPP, ByVal upara As UInt32) As Integer
         formMain.fm.OutLog("  ! s7f25_send callback() end_status = " + end_status.ToString() + vbCrLf)
         If (0 = end_status) Then
             'ack
-            disp_fpp_info.disp_PrilavelFPP(info)
+            disp_fpp_info.disp_DshFPP(info)
         End If
         ' Disposed whatever end_status is, because the callback owns the reply buffer in non-block
         ' mode.

@@ -1,6 +1,6 @@
 #Region "Imports statements"
 
-Imports PrinoRix.DshEngClass
+Imports DshEngClass
 Imports System.Runtime.InteropServices
 
 

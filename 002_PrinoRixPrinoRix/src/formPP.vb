@@ -1,4 +1,3 @@
-Imports Eng4Class64
 Imports DshEngClass
 
 Partial Public Class formPP

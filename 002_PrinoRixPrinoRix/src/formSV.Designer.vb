@@ -1,4 +1,4 @@
-Imports PrilavelEngClass
+Imports DshEngClass
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class formSV

@@ -1,5 +1,5 @@
 Option Strict On
-Imports PrilavelEngClass
+Imports DshEngClass
 
 Public Class formSV
     Private fm As formMain
@@ -8,13 +8,13 @@ Public Class formSV
     Private Const MAX_ID As Integer = 256
     Private id_list(MAX_ID - 1) As UInteger
     Private name_list(MAX_ID - 1) As String
-    Private sv_class As PrilavelSV
+    Private sv_class As DshSV
 
     Public Const UNDEFID As Integer = -1
     ' -- call form --
     Private f_dgv As formDgv = Nothing
     '---------------------
-    Private disp_PrilavelTMsg As disp_PrilavelTMsg = Nothing
+    Private disp_DshTMsg As disp_DshTMsg = Nothing
 
 
    Private Sub formSV_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -24,7 +24,7 @@ Public Class formSV
         ' Opens at the top of the screen, just right of the main form.
         Me.Left = fm.Left + fm.Width
 
-        sv_class = New PrilavelSV(0)
+        sv_class = New DshSV(0)
         ' The engine fills id_list and name_list in parallel, up to MAX_ID entries, and returns
         ' how many it wrote. Combo item i must stay matched to id_list(i) and name_list(i).
         id_count = sv_class.get_id_list(id_list, name_list, MAX_ID)
@@ -51,7 +51,7 @@ Public Class formSV
         ' this form be opened.
         formid.fSV = Nothing
         fm.btnSv.Enabled = True
-        call class_form_info.reset_form_info(PrilavelFormName.eSvForm)
+        call class_form_info.reset_form_info(DshFormName.eSvForm)
 
     End Sub
     Private Sub btnQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuit.Click
@@ -60,7 +60,7 @@ Public Class formSV
 
 
     Private Sub OutLog(ByVal str As String)
-        PrilavelLog.log(str + vbCrLf)
+        DshLog.log(str + vbCrLf)
     End Sub
 
     Private Function get_id() As Integer
@@ -88,14 +88,14 @@ Public Class formSV
         Dim count As Integer = sv_class.get_id_list(id_list, name_list, MAX_ID)
 
         For i As Integer = 0 To count - 1
-            OutLog("    " + PrilavelLib.LeftPad(i.ToString(), 3) + ". = " + PrilavelLib.LeftPad(id_list(i).ToString(), 5) + " " + name_list(i) + vbCrLf)
+            OutLog("    " + DshLib.LeftPad(i.ToString(), 3) + ". = " + DshLib.LeftPad(id_list(i).ToString(), 5) + " " + name_list(i) + vbCrLf)
         Next i
 
     End Sub
 
     Private Sub btnGetAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetAll.Click
         Dim id As UInteger = CUInt(Me.get_id())
-        Call disp_v_info.disp_PrilavelSV(sv_class)
+        Call disp_v_info.disp_DshSV(sv_class)
     End Sub
 
     Private Sub btnGetName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetName.Click
@@ -114,7 +114,7 @@ Public Class formSV
         Dim val_str As String = txtVal.Text
         ' The value text is converted to data in the variable's own format before it is passed to
         ' the engine.
-        Dim p As IntPtr = PrilavelLib.StringToFormatData(val_str, sv_class.format)
+        Dim p As IntPtr = DshLib.StringToFormatData(val_str, sv_class.format)
         If sv_class.set_value(p) < 0 Then
             OutLog(" !! set error")
         Else
@@ -132,7 +132,7 @@ Public Class formSV
         End If
         Dim str As String
 
-        str = PrilavelLib.ptr_to_string(sv_class.value, sv_class.format)
+        str = DshLib.ptr_to_string(sv_class.value, sv_class.format)
         OutLog("    value = " + str)
 
         ' -- list var --
@@ -247,7 +247,7 @@ Public Class formSV
         If sv_class.valid = False Then
             Return
         End If
-        Dim str As String = PrilavelLib.ptr_to_string(sv_class.nominal, sv_class.format)
+        Dim str As String = DshLib.ptr_to_string(sv_class.nominal, sv_class.format)
         OutLog("    nominal = " + str)
     End Sub
 
@@ -256,7 +256,7 @@ Public Class formSV
         If sv_class.valid = False Then
             Return
         End If
-        Dim str As String = PrilavelLib.ptr_to_string(sv_class.min_value, sv_class.format)
+        Dim str As String = DshLib.ptr_to_string(sv_class.min_value, sv_class.format)
         OutLog("    min = " + str)
     End Sub
 
@@ -265,7 +265,7 @@ Public Class formSV
         If sv_class.valid = False Then
             Return
         End If
-        Dim str As String = PrilavelLib.ptr_to_string(sv_class.max_value, sv_class.format)
+        Dim str As String = DshLib.ptr_to_string(sv_class.max_value, sv_class.format)
         OutLog("    max = " + str)
     End Sub
 
@@ -293,7 +293,7 @@ Public Class formSV
             Return
         End If
         Dim val_str As String = txtVal.Text
-        Dim p As IntPtr = PrilavelLib.StringToFormatData(val_str, sv_class.format)
+        Dim p As IntPtr = DshLib.StringToFormatData(val_str, sv_class.format)
         Dim ret As Integer = sv_class.check_value(p)
         ' 0 means the value is within limits, -2 means it is below min and -3 means it is above
         ' max. Any other code is logged as an ID error.
@@ -327,7 +327,7 @@ Public Class formSV
         If id = UNDEFID Then
             Return
         End If
-        txtVal.Text = PrilavelLib.ptr_to_string(sv_class.value, sv_class.format)
+        txtVal.Text = DshLib.ptr_to_string(sv_class.value, sv_class.format)
     End Sub
     '-------------------------------------------------------------
     '  Window message

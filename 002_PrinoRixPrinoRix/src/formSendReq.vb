@@ -1,5 +1,4 @@
-Imports Eng4Class64
-Imports DshFormLib64
+Imports DshEngClass
 
 Public Class formSendReq
     Dim fm As formMain

@@ -1,7 +1,7 @@
 Public Class formSPOOL
     '-------------------------------------------------------------------------
     Private fm As formMain
-    Private req_class As PrilavelEngClass.PrilavelSpool
+    Private req_class As DshEngClass.DshSpool
 
     ''' <summary>
     ''' Indexed directly by stream number, so a stream must be 0 to 127; the form only fills and
@@ -23,7 +23,7 @@ Public Class formSPOOL
         '----
         cbStream.SelectedIndex = 0
         cbFunction.SelectedIndex = 0
-        req_class = New PrilavelEngClass.PrilavelSpool
+        req_class = New DshEngClass.DshSpool
         '----
         For s = 1 To 127
             s_f_list(s).f_count = 0
@@ -51,7 +51,7 @@ Public Class formSPOOL
     End Sub
 
     Private Sub OutLog(ByVal str As String)
-        PrilavelLog.log(str + vbCrLf)
+        DshLog.log(str + vbCrLf)
     End Sub
     '-------------------------------------------------------------------------
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click

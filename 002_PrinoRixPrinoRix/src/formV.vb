@@ -1,9 +1,9 @@
 Option Strict Off
 Imports System.Runtime.InteropServices.Marshal
 Imports System.Runtime.InteropServices
-Imports PrilavelEngClass
-Imports PrilavelList
-Imports PrilavelDefine
+Imports DshEngClass
+Imports DshList
+Imports DshDefine
 
 Public Class formV
 
@@ -20,7 +20,7 @@ Public Class formV
     Private id_count As Integer
     Private id_list(MAX_ID - 1) As UInteger
     Private name_list(MAX_ID - 1) As String
-    Private v_class As PrilavelV
+    Private v_class As DshV
     Public Const UNDEFID As Integer = -1
 
 #Region " form itself operation "
@@ -31,7 +31,7 @@ Public Class formV
         ' The form opens at the top of the screen, just right of the main form.
         Me.Left = fm.Left + fm.Width
 
-        v_class = New PrilavelV(0)
+        v_class = New DshV(0)
         ' At most MAX_ID (256) IDs are read. With none, the combo stays empty and no item is
         ' selected.
         id_count = v_class.get_id_list(id_list, name_list, MAX_ID)
@@ -69,7 +69,7 @@ Public Class formV
 
 #Region " control operations "
     Private Sub OutLog(ByVal str As String)
-        PrilavelLog.log(str & vbCrLf)    ' cr lf
+        DshLog.log(str & vbCrLf)    ' cr lf
     End Sub
     Private Function get_id() As Integer
         Dim vid As UInteger
@@ -94,14 +94,14 @@ Public Class formV
         ' so the lists must keep their order for the selection to stay meaningful.
         id_cnt = v_class.get_id_list(id_list, name_list, MAX_ID)
         For i = 0 To id_cnt - 1
-            Call OutLog("    " & PrilavelLib.LeftPad(i.ToString, 3) & ". = " & PrilavelLib.LeftPad(id_list(i).ToString, 5) & " " & name_list(i) & vbCrLf)
+            Call OutLog("    " & DshLib.LeftPad(i.ToString, 3) & ". = " & DshLib.LeftPad(id_list(i).ToString, 5) & " " & name_list(i) & vbCrLf)
         Next
     End Sub
 
     Private Sub btnGetAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetAll.Click
         Dim vid As UInteger
         vid = get_id()
-        disp_PrilavelV(v_class)
+        disp_DshV(v_class)
     End Sub
 
     Private Sub btnGetName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetName.Click
@@ -118,7 +118,7 @@ Public Class formV
         Dim str As String
         Dim ptr As IntPtr
         str = txtVal.Text
-        ptr = PrilavelLib.StringToFormatData(str, v_class.format)
+        ptr = DshLib.StringToFormatData(str, v_class.format)
         If v_class.set_value(ptr) < 0 Then
             Call OutLog(" !! set error")
         Else
@@ -133,7 +133,7 @@ Public Class formV
         Dim vid As UInteger
         vid = get_id()
         If v_class.valid = False Then Exit Sub
-        Dim str As String = PrilavelLib.ptr_to_string(v_class.value, v_class.format)
+        Dim str As String = DshLib.ptr_to_string(v_class.value, v_class.format)
         Call OutLog("    value = " & str)
         ' Linked variables are listed only when the ID carries list items.
         If v_class.list_vcount > 0 Then
@@ -166,62 +166,62 @@ Public Class formV
         ' Formats not listed here leave fmt and sval empty and ret at 0, so they are logged as
         ' "value not set". L shares the Int32 read with I4, and B shares the Byte read with U1.
         Select Case v_class.format
-            Case PrilavelV.IC_Format.L
+            Case DshV.IC_Format.L
                 fmt = "L"
                 ret = v_class.get_value(vI4)
                 sval = vI4.ToString
 
-            Case PrilavelV.IC_Format.A
+            Case DshV.IC_Format.A
                 fmt = "A"
                 ret = v_class.get_value(sval)
 
-            Case PrilavelV.IC_Format.B
+            Case DshV.IC_Format.B
                 fmt = "B"
                 ret = v_class.get_value(vU1)
                 sval = vU1.ToString
 
-            Case PrilavelV.IC_Format.U1
+            Case DshV.IC_Format.U1
                 fmt = "U1"
                 ret = v_class.get_value(vU1)
                 sval = vU1.ToString
-            Case PrilavelV.IC_Format.I1
+            Case DshV.IC_Format.I1
                 fmt = "I1"
                 ret = v_class.get_value(vI1)
                 sval = vI1.ToString
-            Case PrilavelV.IC_Format.U2
+            Case DshV.IC_Format.U2
                 fmt = "U2"
                 ret = v_class.get_value(vU2)
                 sval = vU2.ToString
-            Case PrilavelV.IC_Format.I2
+            Case DshV.IC_Format.I2
                 fmt = "I2"
                 ret = v_class.get_value(vI2)
                 sval = vI2.ToString
-            Case PrilavelV.IC_Format.U4
+            Case DshV.IC_Format.U4
                 fmt = "U4"
                 ret = v_class.get_value(vU4)
                 sval = vU4.ToString
-            Case PrilavelV.IC_Format.I4
+            Case DshV.IC_Format.I4
                 fmt = "I4"
                 ret = v_class.get_value(vI4)
                 sval = vI4.ToString
-            Case PrilavelV.IC_Format.U8
+            Case DshV.IC_Format.U8
                 fmt = "U8"
                 ret = v_class.get_value(vU8)
                 sval = vU8.ToString
-            Case PrilavelV.IC_Format.I8
+            Case DshV.IC_Format.I8
                 fmt = "I8"
                 ret = v_class.get_value(vI8)
                 sval = vI8.ToString
-            Case PrilavelV.IC_Format.F4
+            Case DshV.IC_Format.F4
                 fmt = "F4"
                 ret = v_class.get_value(vF4)
                 sval = vF4.ToString
-            Case PrilavelV.IC_Format.F8
+            Case DshV.IC_Format.F8
                 fmt = "F8"
                 ret = v_class.get_value(vF8)
                 sval = vF8.ToString
 
-            Case PrilavelV.IC_Format.Flag
+            Case DshV.IC_Format.Flag
                 fmt = "BOOLEAN"
                 ret = v_class.get_value(vBoolean)
                 sval = vBoolean.ToString
@@ -251,7 +251,7 @@ Public Class formV
         v_class.set_id(vid)
         If v_class.valid = False Then Exit Sub
         Dim str As String
-        str = PrilavelLib.ptr_to_string(v_class.nominal, v_class.format)
+        str = DshLib.ptr_to_string(v_class.nominal, v_class.format)
         Call OutLog("    nominal = " & str)
     End Sub
 
@@ -259,7 +259,7 @@ Public Class formV
         Dim vid As UInteger
         vid = get_id()
         If v_class.valid = False Then Exit Sub
-        Dim str As String = PrilavelLib.ptr_to_string(v_class.min_value, v_class.format)
+        Dim str As String = DshLib.ptr_to_string(v_class.min_value, v_class.format)
         Call OutLog("    min = " & str)
     End Sub
 
@@ -267,7 +267,7 @@ Public Class formV
         Dim vid As UInteger
         vid = get_id()
         If v_class.valid = False Then Exit Sub
-        Dim str As String = PrilavelLib.ptr_to_string(v_class.max_value, v_class.format)
+        Dim str As String = DshLib.ptr_to_string(v_class.max_value, v_class.format)
         Call OutLog("    max = " & str)
     End Sub
 
@@ -294,7 +294,7 @@ Public Class formV
         If v_class.valid = False Then Exit Sub
         Dim str As String
         str = txtVal.Text
-        Dim ptr As IntPtr = PrilavelLib.StringToFormatData(str, v_class.format)
+        Dim ptr As IntPtr = DshLib.StringToFormatData(str, v_class.format)
         ' Codes 0, -2 and -3 get their own messages; any other return, including other negatives,
         ' is logged as an id error.
         ret = v_class.check_value(ptr)
@@ -328,7 +328,7 @@ Public Class formV
         ' get_id returns -1 when the selected ID is rejected, and this test is meant to skip the
         ' text box update in that case.
         If vid = UNDEFID Then Exit Sub
-        txtVal.Text = PrilavelLib.ptr_to_string(v_class.value, v_class.format)
+        txtVal.Text = DshLib.ptr_to_string(v_class.value, v_class.format)
     End Sub
 
     Private f_dgv As formDgv = Nothing
@@ -344,8 +344,8 @@ Public Class formV
         MyBase.WndProc(m)
     End Sub
 
-    '-- disp_PrilavelTMsg
-    Private disp_PrilavelTMsg As disp_PrilavelTMsg = Nothing
+    '-- disp_DshTMsg
+    Private disp_DshTMsg As disp_DshTMsg = Nothing
 
     Private Sub btnShowDgv_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnShowDgv.Click
         f_dgv = New formDgv()

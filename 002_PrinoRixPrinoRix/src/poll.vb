@@ -1,6 +1,6 @@
 Imports System.Threading
 Imports System.Runtime.InteropServices
-Imports Eng4Class64
+Imports DshEngClass
 
 
 ''' <summary>

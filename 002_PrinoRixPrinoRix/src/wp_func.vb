@@ -1,5 +1,5 @@
 Imports System.Runtime.InteropServices
-Imports Eng4Vb
+Imports DshEngClass
 Public Class wp_func
 
     ''' <summary>

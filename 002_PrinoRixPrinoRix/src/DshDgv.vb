@@ -1,0 +1,4 @@
+Namespace DshDgvLib
+    Public Class DshDgv
+    End Class
+End Namespace

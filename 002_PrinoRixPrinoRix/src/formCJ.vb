@@ -1,0 +1,3 @@
+Public Class formCJ
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class formDgv
+    Inherits System.Windows.Forms.Form
+End Class

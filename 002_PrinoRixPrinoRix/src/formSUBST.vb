@@ -1,0 +1,3 @@
+Public Class formSUBST
+    Inherits System.Windows.Forms.Form
+End Class
