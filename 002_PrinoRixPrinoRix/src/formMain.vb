@@ -183,7 +183,7 @@ Public Class formMain
 
     End Sub
 
-    Private Sub formMain_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub formMain_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim end_flag As Integer
 
         ' Nothing was set up when the load detected a second instance, so there is nothing to
