@@ -33,11 +33,6 @@ namespace DshEngClass
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TAL_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TAL_S5F1_INFO
     {
     }

@@ -172,6 +172,7 @@ Public Class formAL
 	Private Sub btnNAlarm_Click(sender As Object, e As EventArgs) Handles btnNAlarm.Click
 		Dim ei As Integer
 		alid = id_list(cbAlid.SelectedIndex)
+		al_flag = cbOccurRecovery.SelectedIndex
 		' Index 1 runs send_wait on a worker thread; otherwise send returns at once and completion
 		' arrives in callback_NotifyAlarm.
 		If cbBlock.SelectedIndex = 1 Then	' ブロック
@@ -212,7 +213,6 @@ Public Class formAL
 		OutLog("    ei = " & ei.ToString())
 		If ei = 0 Then
 			disp_send_result(alid)
-			s5f1_end_flag = 1
 			s5f1_count += 1
 			' The count box is updated by WndProc (case 3007) on the form's thread rather than
 			' from this thread; 3008 steps cbAlid for the next loop send.
@@ -221,30 +221,31 @@ Public Class formAL
 				eng_lib.SendMessage(h_AL, 3008, 0, 0)
 			End If
 		End If
+		s5f1_end_flag = 1
 		obj_info.Dispose()
 		obj_s5f1.Dispose()
 	End Sub
 
 	Private Shared Function callback_NotifyAlarm(ByVal end_status As Integer, ByVal alid As UInteger, ByVal upara As UInteger) As Integer
 		fm.OutLog("  ! NotifyAlarmCallback() end_status = " & end_status.ToString() & vbCrLf)
-		' Only a zero end_status counts as a delivered report and drives the loop.
+		' Only a zero end_status counts as a delivered report and steps the loop to the next ALID.
 		If end_status = 0 Then
 			disp_send_result(alid)
-			s5f1_end_flag = 1
 			s5f1_count += 1
 			eng_lib.SendMessage(h_AL, 3007, 0, 0)
 			If s5f1_loop_flag = 1 Then
 				eng_lib.SendMessage(h_AL, 3008, 0, 0)
 			End If
 		End If
+		s5f1_end_flag = 1
 		Return 0
 	End Function
 
 	Private Sub timer1_Tick(sender As Object, e As EventArgs) Handles timer1.Tick
 		If s5f1_end_flag = 1 Then
 			If s5f1_loop_flag = 1 Then
-				' Cleared before sending so later ticks send nothing until a successful completion
-				' sets it back to 1.
+				' Cleared before sending so later ticks send nothing until the send ends and sets it
+				' back to 1.
 				s5f1_end_flag = 0
 
 				' Wraps to the first ID, e.g. with id_count = 3, index 2 goes to 0. Changing cbId
