@@ -143,21 +143,6 @@ namespace DshEngClass
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TERCMD_HERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TERCMD_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TERCMD_PARA
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TERR_INFO
     {
     }
@@ -360,16 +345,6 @@ namespace DshEngClass
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TRCMD_HERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TRCMD_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TRCP_ACT_INFO
     {
     }
@@ -490,26 +465,6 @@ namespace DshEngClass
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TSPOOL_ERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TSPOOL_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TSTRE_ERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TSTRE_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TSUBST_INFO
     {
     }
@@ -526,11 +481,6 @@ namespace DshEngClass
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TSV_NAME_LIST
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TTERMTEXT_INFO
     {
     }
 

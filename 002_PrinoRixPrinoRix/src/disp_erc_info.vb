@@ -14,6 +14,7 @@ Class disp_erc_info
         Dim cnt As Integer
         Dim paraval As String
         OutLog("----- DshERCmd Class Information -----")
+        OutLog("    dataid     = " & info.dataid.ToString)
         OutLog("    objspec    = " & Convert.ToString(info.objspec))
         OutLog("    command    = " & Convert.ToString(info.cmd))
         OutLog("    para count = " & info.count.ToString)

@@ -27,8 +27,8 @@ Public Class formSPOOL
         '----
         For s = 1 To 127
             s_f_list(s).f_count = 0
-            ' Each stream keeps at most 16 functions locally (slots 0 to 15).
-            ReDim s_f_list(s).f_list(15)
+            ' Each stream keeps at most 128 functions locally (slots 0 to 127), as the engine does.
+            ReDim s_f_list(s).f_list(127)
             ' A negative return means the stream could not be read; the count then stays at 0.
             f = req_class.get(s, s_f_list(s).f_list)
             If f > 0 Then
@@ -182,6 +182,7 @@ Public Class formSPOOL
         For i = 0 To cbStream.Items.Count - 1
             cbStream.SelectedIndex = i
             set_a_stream(Convert.ToInt32(cbStream.Text, 10))
+            req_class.set(Convert.ToInt32(cbStream.Text, 10))
         Next i
         cbStream.SelectedIndex = n
     End Sub
