@@ -138,21 +138,6 @@ namespace DshEngClass
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TERCMD_HERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TERCMD_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TERCMD_PARA
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TERR_INFO
     {
     }
@@ -355,16 +340,6 @@ namespace DshEngClass
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TRCMD_HERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TRCMD_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TRCP_ACT_INFO
     {
     }
@@ -485,26 +460,6 @@ namespace DshEngClass
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TSPOOL_ERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TSPOOL_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TSTRE_ERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TSTRE_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TSUBST_INFO
     {
     }
@@ -521,11 +476,6 @@ namespace DshEngClass
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TSV_NAME_LIST
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TTERMTEXT_INFO
     {
     }
 
