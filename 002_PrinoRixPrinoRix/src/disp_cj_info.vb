@@ -136,7 +136,7 @@ Class disp_cj_info
         OutLog("         count   = " & info.count.ToString)
         If info.count > 0 Then
             For i As Integer = 0 To info.count - 1
-                Dim dceid As New DshEngClass.DshCE(formid.fm.ceid_list.id_list(i))
+                Dim dceid As New DshEngClass.DshCE(info.ceid_list(i))
                 OutLog("           " & i.ToString & ". " & info.ceid_list(i) & "  " & dceid.name)
             Next
         End If  '   (list output size != 0)

@@ -23,7 +23,6 @@ Class s14f11_proc
 		error_cnt = 0
 		req_class = New DshEngClass.DshCj()
 		ei = req_class.decode(smsg)
-		If ei = 0 Then
 			If ei = 0 Then
 				Dim st As Integer
 
@@ -67,6 +66,5 @@ Class s14f11_proc
 
 			'-- send response
 			res.response(trid, set_res)
-		End If
 	End Sub
 End Class
