@@ -43,6 +43,7 @@ Public Class SECS2_MsgReg
            (InlineAssignHelper(ret, eng_class.set_pri_msg(7, 23)) = 0) AndAlso _
            (InlineAssignHelper(ret, eng_class.set_pri_msg(15, 3)) = 0) AndAlso _
            (InlineAssignHelper(ret, eng_class.set_pri_msg(15, 5)) = 0) AndAlso _
+           (InlineAssignHelper(ret, eng_class.set_pri_msg(15, 17)) = 0) AndAlso _
            (InlineAssignHelper(ret, eng_class.set_pri_msg(15, 13)) = 0) Then
 
             End If

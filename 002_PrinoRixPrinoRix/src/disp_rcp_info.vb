@@ -59,7 +59,7 @@ Friend Class disp_rcp_info
     ''' func picks the extra fields: 8 adds rmspace, and 10 adds rcpstate and rcpver. Any other
     ''' value logs only rmack and the error list. For example, func 8 gives the header "S15F8".
     ''' </summary>
-    Shared Sub disp_DshS15Rsp(ByVal func As Integer, ByRef info As DshEngClass.DshS15Rsp)
+    Shared Function disp_DshS15Rsp(ByVal func As Integer, ByRef info As DshEngClass.DshS15Rsp) As Integer
 
         OutLog("----- Class DshS15Rsp - S15F" + func.ToString + " -----")
 
@@ -85,7 +85,8 @@ Friend Class disp_rcp_info
 
         OutLog("")
 
-    End Sub
+        Return 0
+    End Function
 
     Shared Sub disp_DshRecipeRetrieve(ByRef info As DshEngClass.DshRecipeRetrieve)
         OutLog("----- DshRcpRetrieve Class Information -----")
@@ -94,7 +95,7 @@ Friend Class disp_rcp_info
         OutLog("")
     End Sub
 
-    Shared Sub disp_DshRcpS15F18Rsp(ByRef info As DshEngClass.DshRcpS15F18Rsp)
+    Shared Function disp_DshRcpS15F18Rsp(ByRef info As DshEngClass.DshRcpS15F18Rsp) As Integer
 
         ' i is shared by the section loop and the error loop below.
         Dim i As Integer
@@ -133,7 +134,8 @@ Friend Class disp_rcp_info
 
         OutLog("")
 
-    End Sub
+        Return 0
+    End Function
 
 
     ''' <summary>

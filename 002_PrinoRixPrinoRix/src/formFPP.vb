@@ -126,6 +126,32 @@ Partial Public Class formFPP
         disp_fpp_class()
     End Sub
 
+    ' ----- FPP information from the window -----
+    Private Function set_fppinfo() As Integer
+        Dim ppara_1_2 As Integer
+        Dim ppara_2_3 As UInteger
+        ' ppara2 of CCODE-1 is an I4 and ppara3 of CCODE-2 a U4 (the labels by the boxes); the other
+        ' boxes are texts.
+        If (Not Integer.TryParse(txtPpara_1_2.Text, ppara_1_2)) OrElse (Not UInteger.TryParse(txtPpara_2_3.Text, ppara_2_3)) Then
+            OutLog("  !! ppara is not a number")
+            Return -1
+        End If
+
+        fpp_class.mdln = txtMdln.Text
+        fpp_class.softrev = txtSoftrev.Text
+
+        Dim i As Integer = fpp_class.add_ccode(txtCcode_1.Text)
+        fpp_class.add_para(i, txtPpara_1_1.Text)
+        fpp_class.add_para(i, ppara_1_2)
+
+        i = fpp_class.add_ccode(txtCcode_2.Text)
+        fpp_class.add_para(i, txtPpara_2_1.Text)
+        fpp_class.add_para(i, txtPpara_2_2.Text)
+        fpp_class.add_para(i, ppara_2_3)
+
+        Return 0
+    End Function
+
     ' ----- Get FPP information from the local -----
     Private Sub btnGetInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetInfo.Click
         Dim i As Integer = fpp_class.get(id_list(cbId.SelectedIndex))

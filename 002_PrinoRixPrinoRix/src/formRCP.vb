@@ -48,6 +48,7 @@ Public Class formRCP
         '位置
         Me.Top = 0
         fm = formid.fm
+        formid.fRCP = Me
         ' This places the form just right of the main form; for example, Left 100 and Width 400
         ' give 500.
         Me.Left = fm.Left + fm.Width
@@ -192,7 +193,7 @@ Public Class formRCP
     End Sub
 
     'rcp情報削除
-    Private Sub btnDelIno_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnDelIno_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelIno.Click
         Dim ei As Integer
 
         ei = rcp_class.delete(id_list(cbId.SelectedIndex))
