@@ -14,7 +14,7 @@ Partial Public Class formDV
   Dim name_list(MAX_ID - 1) As String
   Dim dv_class As DshEngClass.DshDV
 #End Region
-  Public Const UNDEFID As Integer = -1
+  Public Const UNDEFID As UInt32 = UInt32.MaxValue
   Dim f_dgv As formDgv = Nothing
   Private disp_DshTMsg As disp_DshTMsg = Nothing
 
@@ -63,7 +63,7 @@ Partial Public Class formDV
   Private Sub OutLog(ByVal str As String)
     DshLog.log(str & Chr(13) & Chr(10))
   End Sub
-  Private Function get_id() As Integer
+  Private Function get_id() As UInt32
     Dim id As UInt32 = id_list(cbId.SelectedIndex)
     dv_class.set_id(id)
     ' Callers test dv_class.valid again rather than the return value. The ID set here stays on
@@ -316,7 +316,7 @@ Partial Public Class formDV
   '-----------------------------------------------------------
   Private Sub refresh_val()
     Dim id As UInt32 = get_id()
-    If id = UInt64.MaxValue Then
+    If id = UNDEFID Then
       Return
     End If
     ' The current value is put in the text box, so set and check start from it.

@@ -8,7 +8,7 @@ Public Class formEC
     Dim name_list(MAX_ID - 1) As String
     Dim ec_class As DshEc
 
-    Public Const UNDEFID As Integer = -1
+    Public Const UNDEFID As UInt32 = UInt32.MaxValue
 
     Private Sub formEC_Load(ByVal sender As System.Object, _
                             ByVal e As System.EventArgs) _
@@ -68,7 +68,7 @@ Public Class formEC
     ''' and name_list. Combo item i always stands for id_list(i), since the items were added in list
     ''' order.
     ''' </summary>
-    Private Function get_id() As Integer
+    Private Function get_id() As UInt32
         Dim id As UInt32
 
         id = id_list(cbId.SelectedIndex)

@@ -2,6 +2,9 @@
 
 Imports DshEngClass
 Imports System.Runtime.InteropServices
+Imports PrinoRix.PrinoRix.DshLog
+Imports PrinoRix.PrinoRix.class_form_info
+Imports PrinoRix.PrinoRix.disp_limit_info
 
 
 #End Region
@@ -18,6 +21,9 @@ Partial Public Class formLIMIT
     Private obj_info As DshLimit
     Public Const UNDEFID As Int32 = -1
     Private vid_info As DshV
+    Private Enum FORM_INDEX
+        LIMIT = FX_LIMIT
+    End Enum
     ''' <summary>
     ''' Number of limit rows on screen; set_limit_info accepts counts from 1 up to this value.
     ''' </summary>

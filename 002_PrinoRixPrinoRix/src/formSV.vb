@@ -10,7 +10,10 @@ Public Class formSV
     Private name_list(MAX_ID - 1) As String
     Private sv_class As DshSV
 
-    Public Const UNDEFID As Integer = -1
+    Public Const UNDEFID As UInteger = UInteger.MaxValue
+    Private Enum DshFormName
+        eSvForm = class_form_info.FX_SV
+    End Enum
     ' -- call form --
     Private f_dgv As formDgv = Nothing
     '---------------------
@@ -63,7 +66,7 @@ Public Class formSV
         DshLog.log(str + vbCrLf)
     End Sub
 
-    Private Function get_id() As Integer
+    Private Function get_id() As UInteger
 
         ' The combo index is used directly as the index into id_list, which relies on the parallel
         ' order set at load.
@@ -76,7 +79,7 @@ Public Class formSV
             Return UNDEFID
         End If
         OutLog("** svid = " + id.ToString() + " " + name_list(cbId.SelectedIndex))
-        Return CInt(id)
+        Return id
 
     End Function
     Private Sub btnGetList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetList.Click

@@ -4,6 +4,8 @@ Imports System.Runtime.InteropServices
 Imports DshEngClass
 Imports DshList
 Imports DshDefine
+Imports PrinoRix.PrinoRix.class_form_info
+Imports PrinoRix.PrinoRix.disp_v_info
 
 Public Class formV
 
@@ -21,7 +23,10 @@ Public Class formV
     Private id_list(MAX_ID - 1) As UInteger
     Private name_list(MAX_ID - 1) As String
     Private v_class As DshV
-    Public Const UNDEFID As Integer = -1
+    Public Const UNDEFID As UInteger = UInteger.MaxValue
+    Private Enum Mform
+        _V = FX_V
+    End Enum
 
 #Region " form itself operation "
     Private Sub formV_Load(ByVal sender As Object, ByVal e As System.EventArgs) _
@@ -71,7 +76,7 @@ Public Class formV
     Private Sub OutLog(ByVal str As String)
         DshLog.log(str & vbCrLf)    ' cr lf
     End Sub
-    Private Function get_id() As Integer
+    Private Function get_id() As UInteger
         Dim vid As UInteger
         ' The combo index doubles as the index into id_list and name_list, because items were
         ' added in array order; sorting or reordering the combo would break that mapping.
@@ -79,7 +84,7 @@ Public Class formV
         v_class.set_id(vid)
         If v_class.valid = False Then
             Call OutLog("!! vid invalid")
-            Return -1
+            Return UNDEFID
         End If
         Call OutLog("** vid = " & vid.ToString & " " & name_list(cbId.SelectedIndex))
         Return vid
@@ -325,8 +330,8 @@ Public Class formV
     Private Sub refresh_val()
         Dim vid As UInteger
         vid = get_id()
-        ' get_id returns -1 when the selected ID is rejected, and this test is meant to skip the
-        ' text box update in that case.
+        ' get_id returns UNDEFID when the selected ID is rejected, and this test skips the text box
+        ' update in that case.
         If vid = UNDEFID Then Exit Sub
         txtVal.Text = DshLib.ptr_to_string(v_class.value, v_class.format)
     End Sub
