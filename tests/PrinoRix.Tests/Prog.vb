@@ -1,0 +1,174 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports PrinoRix.PrinoRix
+
+''' <summary>
+''' Runs the program in the test process as its start does: formMain shown on one UI thread
+''' (with the log and debug windows it opens), the working folder bin/. Message boxes are closed
+''' and their texts kept. The host stand-in runs as a process.
+''' </summary>
+Public Class Prog
+    Public Shared ReadOnly BinDir As String = AppDomain.CurrentDomain.BaseDirectory
+    Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(BinDir, ".."))
+    Public Shared ReadOnly Boxes As New List(Of String)
+    Private Shared ui As Control
+    Private Shared ReadOnly F As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Public fm As formMain
+
+    Shared Sub New()
+        Environment.CurrentDirectory = BinDir
+        Dim ready As New ManualResetEvent(False)
+        Dim t As New Thread(Sub()
+                                Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
+                                ui = New Control()
+                                ui.CreateControl()
+                                Dim h = ui.Handle
+                                ready.Set()
+                                Application.Run()
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        ready.WaitOne()
+        Dim closer As New Thread(AddressOf close_boxes)
+        closer.IsBackground = True
+        closer.Start()
+    End Sub
+
+    ''' <summary>Runs a on the UI thread and waits for it.</summary>
+    Public Shared Sub UI(ByVal a As Action)
+        ui.Invoke(a)
+    End Sub
+
+    Public Shared Function UI(Of T)(ByVal fn As Func(Of T)) As T
+        Return CType(ui.Invoke(fn), T)
+    End Function
+
+    Private Shared Sub close_boxes()
+        Do
+            Thread.Sleep(200)
+            ui.BeginInvoke(New Action(Sub()
+                                          For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                              If f.GetType().Name = "MessageBoxForm" Then
+                                                  SyncLock Boxes
+                                                      Boxes.Add(box_text(f))
+                                                  End SyncLock
+                                                  f.Close()
+                                              End If
+                                          Next
+                                      End Sub))
+        Loop
+    End Sub
+
+    Private Shared Function box_text(ByVal f As Form) As String
+        For Each fi As FieldInfo In f.GetType().GetFields(F)
+            If fi.FieldType Is GetType(String) AndAlso fi.Name.Contains("text") Then Return CStr(fi.GetValue(f))
+        Next
+        Return f.Text
+    End Function
+
+    ''' <summary>Starts the program: formMain shown, as the program's start does.</summary>
+    Public Shared Function Start() As Prog
+        Dim p As New Prog
+        UI(Sub()
+               p.fm = New formMain()
+               p.fm.Show()
+           End Sub)
+        Return p
+    End Function
+
+    ''' <summary>Closes the main window; the mutex of this instance is let go, as at the end of the process.</summary>
+    Public Sub Close()
+        UI(Sub() fm.Close())
+        If UI(Function() fm.IsDisposed) Then
+            GetType(formMain).GetMethod("close_app_mutex", F).Invoke(fm, Nothing)
+        End If
+    End Sub
+
+    ''' <summary>A control or field of a form, by name.</summary>
+    Public Shared Function Member(ByVal o As Object, ByVal name As String) As Object
+        Dim t As Type = o.GetType()
+        While t IsNot Nothing
+            Dim p As PropertyInfo = t.GetProperty(name, F Or BindingFlags.DeclaredOnly)
+            If p IsNot Nothing Then Return p.GetValue(o)
+            Dim fi As FieldInfo = t.GetField(name, F Or BindingFlags.DeclaredOnly)
+            If fi IsNot Nothing Then Return fi.GetValue(o)
+            t = t.BaseType
+        End While
+        Throw New MissingMemberException(o.GetType().Name, name)
+    End Function
+
+    ''' <summary>Clicks the button as the user does (nothing happens while it is disabled).</summary>
+    Public Shared Sub Click(ByVal f As Form, ByVal button As String)
+        UI(Sub() CType(Member(f, button), Button).PerformClick())
+    End Sub
+
+    Public Shared Function Enabled(ByVal f As Form, ByVal control As String) As Boolean
+        Return UI(Function() CType(Member(f, control), Control).Enabled)
+    End Function
+
+    Public Shared Sub SetIndex(ByVal f As Form, ByVal combo As String, ByVal index As Integer)
+        UI(Sub() CType(Member(f, combo), ComboBox).SelectedIndex = index)
+    End Sub
+
+    Public Shared Sub SetText(ByVal f As Form, ByVal control As String, ByVal text As String)
+        UI(Sub() CType(Member(f, control), Control).Text = text)
+    End Sub
+
+    ''' <summary>The program's log file so far.</summary>
+    Public Shared Function Log() As String
+        Using s As New FileStream(Path.Combine(BinDir, "Eng4ClassDemo.log"), FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            Return New StreamReader(s).ReadToEnd()
+        End Using
+    End Function
+
+    ''' <summary>Waits until the log holds text (after the log had skip characters).</summary>
+    Public Shared Function WaitLog(ByVal text As String, Optional ByVal skip As Integer = 0, Optional ByVal ms As Integer = 15000) As Boolean
+        Dim t As DateTime = DateTime.Now.AddMilliseconds(ms)
+        Do
+            Dim s As String = Log()
+            If s.Length > skip AndAlso s.IndexOf(text, skip, StringComparison.Ordinal) >= 0 Then Return True
+            If DateTime.Now > t Then Return False
+            Thread.Sleep(100)
+        Loop
+    End Function
+
+    Public Shared Function Wait(ByVal cond As Func(Of Boolean), Optional ByVal ms As Integer = 15000) As Boolean
+        Dim t As DateTime = DateTime.Now.AddMilliseconds(ms)
+        Do
+            If cond() Then Return True
+            If DateTime.Now > t Then Return False
+            Thread.Sleep(100)
+        Loop
+    End Function
+
+    ''' <summary>
+    ''' Starts the host stand-in with these messages (SML-like text); it stays wait seconds after
+    ''' the last one. HostOut reads what it printed.
+    ''' </summary>
+    Public Shared Function HostStart(ByVal wait As Double, ParamArray msgs() As String) As Process
+        Dim psi As New ProcessStartInfo("python3")
+        psi.Arguments = """" & Path.Combine(Root, "stubs", "host", "host.py") & """ --wait " &
+            wait.ToString(Globalization.CultureInfo.InvariantCulture)
+        For Each m As String In msgs
+            psi.Arguments &= " """ & m.Replace("""", "\""") & """"
+        Next
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Return Process.Start(psi)
+    End Function
+
+    Public Shared Function HostOut(ByVal p As Process) As String
+        Dim out As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        p.Dispose()
+        Return out
+    End Function
+
+    ''' <summary>Runs the host stand-in to its end and returns what it printed.</summary>
+    Public Shared Function Host(ByVal wait As Double, ParamArray msgs() As String) As String
+        Return HostOut(HostStart(wait, msgs))
+    End Function
+End Class
