@@ -23,16 +23,6 @@ namespace DshEngClass
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TACCESS_ERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TACCESS_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TAL_INFO
     {
     }
@@ -59,31 +49,6 @@ namespace DshEngClass
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TBIN_DLIST
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TCACT_CONTENT
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TCACT_ERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TCACT_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TCACT_PARA
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TCAR_INFO
     {
     }
 
@@ -158,22 +123,12 @@ namespace DshEngClass
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TFPP_CCODE
     {
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TFPP_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TGSV_PARA
     {
     }
 
@@ -240,11 +195,6 @@ namespace DshEngClass
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TPACT_CONTENTMAP
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TPACT_INFO
     {
     }
@@ -261,16 +211,6 @@ namespace DshEngClass
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TPOD_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TPORTG_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TPORT_INFO
     {
     }
 
@@ -336,21 +276,6 @@ namespace DshEngClass
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TPRJ_STATE_LIST
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TRACT_ERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TRACT_PARA
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TRACT_INFO
     {
     }
 
@@ -440,52 +365,7 @@ namespace DshEngClass
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TRTC_ATTR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TRTC_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TRTC_PLACE_INST_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TRTC_REMOVE_INST_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TS14F19_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TS14F20_ERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TS14F21_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TS3F35_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TS3F36_ERR_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TSLOT_INFO
     {
     }
 
@@ -506,16 +386,6 @@ namespace DshEngClass
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TSTRE_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TSUBST_INFO
-    {
-    }
-
-    [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
-    public struct TSUBST_LOC_HIST
     {
     }
 

@@ -272,7 +272,7 @@ Public Class formCAR
         For i As Integer = 0 To slot_count - 1
             Dim slot As DshEngClass.DshCarSlot
 
-            slot = New DshEngClass.DshCarSlot(car_slot_id(i), txtSubstid.Text, txtMid.Text, txtLocation.Text)
+            slot = New DshEngClass.DshCarSlot(car_slot_id(i), txtMid.Text, txtSubstid.Text, txtLocation.Text)
             obj_info.add(slot)
         Next
 

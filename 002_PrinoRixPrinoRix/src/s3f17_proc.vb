@@ -219,25 +219,25 @@ Friend Class s3f17_proc
         car_class.id_status = pinfo.id_status
 
       Case 5
-        car_class.capacity = pinfo.capacity
-
         OutLog("  Do_ProceedWithCarrier capacity=" + car_class.capacity.ToString)
 
         Dim i As Integer
         Dim car_slot As DshEngClass.DshCarSlot
         Dim slot_num As Integer
+        Dim smap As Integer = info.get_attr_pos(7)
 
-        slot_num = Math.Min(pinfo.capacity, _
-                            Math.Min(ItemCount(pinfo.slot_map.slotid_list), _
-                                     Math.Min(ItemCount(pinfo.content_map.lotid_list), _
-                                              ItemCount(pinfo.content_map.subst_list))))
+        slot_num = Math.Min(car_class.capacity, _
+                            Math.Min(ItemCount(pinfo.content_map.lotid_list), _
+                                     ItemCount(pinfo.content_map.subst_list)))
 
         For i = 0 To (slot_num - 1)
-          car_slot = New DshEngClass.DshCarSlot(pinfo.slot_map.slotid_list(i), _
+          car_slot = New DshEngClass.DshCarSlot(i + 1, _
                                                 pinfo.content_map.lotid_list(i), _
                                                 pinfo.content_map.subst_list(i), _
                                                 pinfo.location)
-          car_slot.state = pinfo.slot_map.slotid_list(i)
+          If smap >= 0 AndAlso i < info.list(smap).slot_map.count Then
+            car_slot.state = info.list(smap).slot_map.slotid_list(i)
+          End If
           car_class.add(car_slot)
         Next
 
@@ -245,7 +245,7 @@ Friend Class s3f17_proc
         car_class.location = pinfo.location
 
       Case 7
-        Return 0
+        Return 0 ' the slot map is applied with the content map (case 5)
 
       Case 8
         car_class.map_status = pinfo.map_status

@@ -55,7 +55,9 @@ Friend Class s3f27_proc
 
         End If
 
-        Call WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, 3014, access_mode, 0)
+        If Not (DshWpInfo.wp_monitor Is Nothing) Then
+          Call WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, 3014, access_mode, 0)
+        End If
 
       End If
 

@@ -25,6 +25,12 @@ Friend Class s3f35_proc
       errinfo.rpmack = 1
     End If
 
+    Dim rsp As New DshEngClass.DshS3F36Response
+    rsp.response(trid, errinfo)
+    rsp.Dispose()
+
+    DshEngClass.eng_lib.DshFreeTS3F35_INFO(sinfo)
+
   End Sub
   '-------------------------------------------}
 
