@@ -4,8 +4,8 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 ./build.sh
-dotnet build tests/DshEngClass.Tests/DshEngClass.Tests.csproj -c Release -o bin -nologo -v q
-dotnet build tests/PrinoRix.Tests/PrinoRix.Tests.vbproj -c Release -o bin -nologo -v q
+dotnet build tests/DshEngClass.Tests/DshEngClass.Tests.csproj -c Release -o bin -nologo -v q -clp:NoSummary
+dotnet build tests/PrinoRix.Tests/PrinoRix.Tests.vbproj -c Release -o bin -nologo -v q -clp:NoSummary
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 cd bin
 args=(mono "$runner" DshEngClass.Tests.dll PrinoRix.Tests.dll -noshadow -parallel none)

@@ -34,7 +34,7 @@ public class HsmsItemTests
         Assert.Equal(10, HSMS.D_GetItem(ref m, DshMsgConst.A, text, 40));
         Assert.Equal(0x81, alcd);
         Assert.Equal(1001u, alid);
-        Assert.Equal("ALARM TEXT", DshLib.ansi(text));
+        Assert.Equal("ALARM TEXT", System.Text.Encoding.ASCII.GetString(text, 0, 10));
         Marshal.FreeHGlobal(m.buffer);
     }
 

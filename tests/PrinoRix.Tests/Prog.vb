@@ -12,19 +12,23 @@ Public Class Prog
     Public Shared ReadOnly BinDir As String = AppDomain.CurrentDomain.BaseDirectory
     Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(BinDir, ".."))
     Public Shared ReadOnly Boxes As New List(Of String)
-    Private Shared ui As Control
-    Private Shared ReadOnly F As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+    Private Shared ui_ctl As Control
+    Private Shared ReadOnly ALL As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
 
     Public fm As formMain
+    Private mutex As IntPtr
+    Private sys_err As Integer
 
-    Shared Sub New()
+    ''' <summary>Starts the UI thread once (not from a Shared Sub New: the thread reads these fields).</summary>
+    Private Shared Sub init()
+        If ui_ctl IsNot Nothing Then Return
         Environment.CurrentDirectory = BinDir
         Dim ready As New ManualResetEvent(False)
         Dim t As New Thread(Sub()
                                 Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
-                                ui = New Control()
-                                ui.CreateControl()
-                                Dim h = ui.Handle
+                                ui_ctl = New Control()
+                                ui_ctl.CreateControl()
+                                Dim h = ui_ctl.Handle
                                 ready.Set()
                                 Application.Run()
                             End Sub)
@@ -39,17 +43,19 @@ Public Class Prog
 
     ''' <summary>Runs a on the UI thread and waits for it.</summary>
     Public Shared Sub UI(ByVal a As Action)
-        ui.Invoke(a)
+        init()
+        ui_ctl.Invoke(a)
     End Sub
 
     Public Shared Function UI(Of T)(ByVal fn As Func(Of T)) As T
-        Return CType(ui.Invoke(fn), T)
+        init()
+        Return CType(ui_ctl.Invoke(fn), T)
     End Function
 
     Private Shared Sub close_boxes()
         Do
             Thread.Sleep(200)
-            ui.BeginInvoke(New Action(Sub()
+            ui_ctl.BeginInvoke(New Action(Sub()
                                           For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                               If f.GetType().Name = "MessageBoxForm" Then
                                                   SyncLock Boxes
@@ -62,28 +68,35 @@ Public Class Prog
         Loop
     End Sub
 
-    Private Shared Function box_text(ByVal f As Form) As String
-        For Each fi As FieldInfo In f.GetType().GetFields(F)
-            If fi.FieldType Is GetType(String) AndAlso fi.Name.Contains("text") Then Return CStr(fi.GetValue(f))
+    Private Shared Function box_text(ByVal frm As Form) As String
+        For Each fi As FieldInfo In frm.GetType().GetFields(ALL)
+            If fi.FieldType Is GetType(String) AndAlso fi.Name.Contains("text") Then Return CStr(fi.GetValue(frm))
         Next
-        Return f.Text
+        Return frm.Text
     End Function
 
     ''' <summary>Starts the program: formMain shown, as the program's start does.</summary>
     Public Shared Function Start() As Prog
         Dim p As New Prog
+        ' as in a new process: no second-start error left from another instance
+        GetType(formMain).GetField("sys_err", ALL).SetValue(Nothing, 0)
         UI(Sub()
                p.fm = New formMain()
                p.fm.Show()
            End Sub)
+        p.mutex = CType(GetType(formMain).GetField("app_mutex", ALL).GetValue(Nothing), IntPtr)
+        p.sys_err = CInt(GetType(formMain).GetField("sys_err", ALL).GetValue(Nothing))
         Return p
     End Function
 
     ''' <summary>Closes the main window; the mutex of this instance is let go, as at the end of the process.</summary>
     Public Sub Close()
+        ' the program's Shared state as this instance's own process has it
+        GetType(formMain).GetField("sys_err", ALL).SetValue(Nothing, sys_err)
         UI(Sub() fm.Close())
-        If UI(Function() fm.IsDisposed) Then
-            GetType(formMain).GetMethod("close_app_mutex", F).Invoke(fm, Nothing)
+        If Wait(Function() UI(Function() fm.IsDisposed), 5000) Then
+            GetType(formMain).GetField("app_mutex", ALL).SetValue(Nothing, mutex)
+            GetType(formMain).GetMethod("close_app_mutex", ALL).Invoke(fm, Nothing)
         End If
     End Sub
 
@@ -91,9 +104,9 @@ Public Class Prog
     Public Shared Function Member(ByVal o As Object, ByVal name As String) As Object
         Dim t As Type = o.GetType()
         While t IsNot Nothing
-            Dim p As PropertyInfo = t.GetProperty(name, F Or BindingFlags.DeclaredOnly)
+            Dim p As PropertyInfo = t.GetProperty(name, ALL Or BindingFlags.DeclaredOnly)
             If p IsNot Nothing Then Return p.GetValue(o)
-            Dim fi As FieldInfo = t.GetField(name, F Or BindingFlags.DeclaredOnly)
+            Dim fi As FieldInfo = t.GetField(name, ALL Or BindingFlags.DeclaredOnly)
             If fi IsNot Nothing Then Return fi.GetValue(o)
             t = t.BaseType
         End While

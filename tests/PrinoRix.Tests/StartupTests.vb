@@ -31,7 +31,7 @@ Public Class StartupTests
             Assert.Contains("二重起動", Prog.Boxes(0))
             Assert.False(Prog.Enabled(second.fm, "btnStart"))
             Assert.True(Prog.Enabled(first.fm, "btnStart"))
-            Prog.UI(Sub() second.fm.Close())
+            second.Close()
         Finally
             first.Close()
         End Try
