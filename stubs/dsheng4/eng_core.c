@@ -425,7 +425,7 @@ static void enable_step(void *ctx)
     if (go && selected) enable_busy = 1;
     ENG_UNLOCK();
     if (!go) return;
-    if (!selected) { ev_post(enable_step, NULL, comm.comm_delay * 1000); return; }
+    if (!selected) { ev_post(enable_step, NULL, 200); return; }     /* until a host is selected */
     sw_t w;
     sw_init(&w);
     s1f13_body(&w);

@@ -164,6 +164,12 @@ def _s7f5(items):
     return L(A(ppid), A(PPS.get(ppid, 'host body of ' + ppid)))
 
 
+# the replies of each area: replies_*.py beside this file, run in this module's namespace
+for _f in sorted(os.listdir(os.path.dirname(os.path.abspath(__file__)))):
+    if _f.startswith('replies_') and _f.endswith('.py'):
+        exec(open(os.path.join(os.path.dirname(os.path.abspath(__file__)), _f)).read())
+
+
 def default_reply(s, f, items):
     fn = REPLIES.get((s, f))
     return fn(items) if fn else B(0)
@@ -247,6 +253,8 @@ class Host:
         except (ConnectionError, OSError):
             pass
         self.closed = True
+        for ev in list(self.waits.values()):
+            ev.set()
         print('disconnected', flush=True)
 
 

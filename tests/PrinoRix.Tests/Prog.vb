@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.IO
 Imports System.Reflection
 Imports System.Threading
@@ -75,8 +76,47 @@ Public Class Prog
         Return frm.Text
     End Function
 
-    ''' <summary>Starts the program: formMain shown, as the program's start does.</summary>
-    Public Shared Function Start() As Prog
+    Private Shared running As Prog
+
+    ''' <summary>
+    ''' The program with its engine started and GEM communication enabled (the host stand-in sent
+    ''' S1F13), shared by the tests that need no fresh start.
+    ''' </summary>
+    Public Shared Function Engine() As Prog
+        If running Is Nothing Then
+            Dim p As Prog = Start()
+            Try
+                Click(p.fm, "btnStart")
+                Assert.True(WaitLog("Engine Started successfully"))
+                Host(0.5, "S1F13 W <L>")
+                Assert.True(Wait(Function() Lamp(p.fm, "lampGEMconnection") = Color.Lime))
+            Catch
+                If Not Enabled(p.fm, "btnStart") Then Click(p.fm, "btnStop")
+                p.Close()
+                Throw
+            End Try
+            running = p
+        End If
+        Return running
+    End Function
+
+    Public Shared Function Lamp(ByVal f As Form, ByVal name As String) As Color
+        Return UI(Function() CType(Member(f, name), Control).BackColor)
+    End Function
+
+    ''' <summary>
+    ''' Starts the program: formMain shown, as the program's start does, in the working folder dir
+    ''' (bin/ when not given). A shared program still running is stopped and closed first.
+    ''' </summary>
+    Public Shared Function Start(Optional ByVal dir As String = Nothing) As Prog
+        If running IsNot Nothing Then
+            Dim r As Prog = running
+            running = Nothing
+            If Not Enabled(r.fm, "btnStart") Then Click(r.fm, "btnStop")
+            r.Close()
+        End If
+        init()
+        Environment.CurrentDirectory = If(dir, BinDir)
         Dim p As New Prog
         ' as in a new process: no second-start error left from another instance
         GetType(formMain).GetField("sys_err", ALL).SetValue(Nothing, 0)
@@ -132,7 +172,7 @@ Public Class Prog
 
     ''' <summary>The program's log file so far.</summary>
     Public Shared Function Log() As String
-        Using s As New FileStream(Path.Combine(BinDir, "Eng4ClassDemo.log"), FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+        Using s As New FileStream(Path.Combine(Environment.CurrentDirectory, "Eng4ClassDemo.log"), FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
             Return New StreamReader(s).ReadToEnd()
         End Using
     End Function
