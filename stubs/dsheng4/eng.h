@@ -117,10 +117,12 @@ void eng_register_clear(void (*clear)(void));
 int cnf_tokens(char *line, char **tok, int max);
 
 /*
- * Hooks an area may set (NULL when it does not): whether an id of a kind is defined (used by
- * EngSetReserved*: 2 ECID, 4 SVID, 9 CEID), and the event report of EngDisable.
+ * Hooks an area may set (NULL when it does not): whether an id is defined (used by
+ * EngSetReserved*: the variables area answers for kind 2 ECID and 4 SVID, the events area for
+ * kind 9 CEID), and the event report of EngDisable (events area).
  */
-extern int (*eng_id_defined_hook)(int kind, uint32_t id);
+extern int (*eng_var_defined_hook)(int kind, uint32_t id);
+extern int (*eng_ce_defined_hook)(uint32_t ceid);
 extern void (*eng_event_hook)(uint32_t ceid);
 
 /* ---- small helpers ---- */

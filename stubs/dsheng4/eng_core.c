@@ -57,7 +57,8 @@ static struct { const char *kind; cnf_fn fn; } parsers[MAX_KINDS];
 static int n_parsers;
 static void (*clears[MAX_KINDS])(void);
 static int n_clears;
-int (*eng_id_defined_hook)(int kind, uint32_t id);
+int (*eng_var_defined_hook)(int kind, uint32_t id);
+int (*eng_ce_defined_hook)(uint32_t ceid);
 void (*eng_event_hook)(uint32_t ceid);
 
 void cnf_register(const char *kind, cnf_fn fn)
@@ -773,7 +774,8 @@ int EngGetDataFormat(int x) { return (x < 0 || x > 15) ? DSH_ERR_PARAM : eng_id_
 static int set_reserved(int which, int kind, int index, uint32_t id)
 {
     if (index < 0 || index > 15) return DSH_ERR_PARAM;
-    if (eng_id_defined_hook && !eng_id_defined_hook(kind, id)) return DSH_ERR_NOT_FOUND;
+    if (kind == 9 ? (eng_ce_defined_hook && !eng_ce_defined_hook(id))
+                  : (eng_var_defined_hook && !eng_var_defined_hook(kind, id))) return DSH_ERR_NOT_FOUND;
     reserved[which][index] = id;
     return 0;
 }
