@@ -10,3 +10,4 @@ for n in libuser32.so libUser32.so; do cp bin/libUSER32.so bin/$n; done
 gcc -shared -fPIC -O2 -Wall -o bin/libkernel32.so stubs/win32/kernel32.c
 dotnet build stubs/win32/Win32Helper.csproj -c Release -o bin -nologo -v q -clp:NoSummary
 dotnet build 002_PrinoRixPrinoRix/src/PrinoRixPrinoRix.vbproj -c Release -o bin -nologo -v q -clp:NoSummary
+dotnet build stubs/logmon2/logmon2.csproj -c Release -o logmon2 -nologo -v q -clp:NoSummary
