@@ -327,9 +327,9 @@ Public Class formDebug
     Private Sub set_opt_data()
         Dim lv As Integer
 
-        ' The leak-check level is passed to the engine only while fm.btnStart is disabled.
-        ' Otherwise a changed checkbox is saved but not applied.
-        If fm.btnStart.Enabled = False Then          'ｴﾝｼﾞﾝ起動前に設定
+        ' The leak-check level is passed to the engine only before it starts (fm.btnStart
+        ' enabled). A change while it runs is saved and applied at the next program start.
+        If fm.btnStart.Enabled = True Then          'ｴﾝｼﾞﾝ起動前に設定
             lv = 0
             If opt_mem_leak_ck_flag = True Then
                 lv = 1
@@ -434,7 +434,7 @@ Public Class formDebug
                 Next i
                 txtLog.Clear()
                 txtLog.Visible = False
-                For i = 0 To LogList.Items.Count - 2
+                For i = 0 To LogList.Items.Count - 1
                     txtLog.AppendText(LogList.Items(i).ToString)
                 Next i
                 txtLog.Visible = True

@@ -113,7 +113,7 @@ Public Class formLog
                         txtLog.Clear()
                         ' Hidden so the box is not redrawn after each appended line.
                         txtLog.Visible = False
-                        For j = 0 To LogList.Items.Count - 2
+                        For j = 0 To LogList.Items.Count - 1
                             txtLog.AppendText(LogList.Items(j).ToString)
                         Next
                         txtLog.Visible = True

@@ -13,6 +13,9 @@ Public Class Prog
     Public Shared ReadOnly BinDir As String = AppDomain.CurrentDomain.BaseDirectory
     Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(BinDir, ".."))
     Public Shared ReadOnly Boxes As New List(Of String)
+    ''' <summary>The button the user presses in an id or confirm dialog (formDLG, formDlgOkcancel), and the id typed.</summary>
+    Public Shared DlgAnswer As String = "btnOK"
+    Public Shared DlgText As String = Nothing
     Private Shared ui_ctl As Control
     Private Shared ReadOnly ALL As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
 
@@ -58,6 +61,10 @@ Public Class Prog
             Thread.Sleep(200)
             ui_ctl.BeginInvoke(New Action(Sub()
                                           For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                              If DlgAnswer IsNot Nothing AndAlso (TypeOf f Is formDLG OrElse TypeOf f Is formDlgOkcancel) Then
+                                                  If DlgText IsNot Nothing AndAlso TypeOf f Is formDLG Then CType(Member(f, "txtMsg"), Control).Text = DlgText
+                                                  CType(Member(f, DlgAnswer), Button).PerformClick()
+                                              End If
                                               If f.GetType().Name = "MessageBoxForm" Then
                                                   SyncLock Boxes
                                                       Boxes.Add(box_text(f))
@@ -155,7 +162,14 @@ Public Class Prog
 
     ''' <summary>Clicks the button as the user does (nothing happens while it is disabled).</summary>
     Public Shared Sub Click(ByVal f As Form, ByVal button As String)
-        UI(Sub() CType(Member(f, button), Button).PerformClick())
+        UI(Sub()
+               Dim c As Control = CType(Member(f, button), Control)
+               If TypeOf c Is Button Then
+                   CType(c, Button).PerformClick()
+               ElseIf c.Enabled Then       ' a check box: its click toggles it and raises Click
+                   GetType(Control).GetMethod("OnClick", ALL).Invoke(c, {EventArgs.Empty})
+               End If
+           End Sub)
     End Sub
 
     Public Shared Function Enabled(ByVal f As Form, ByVal control As String) As Boolean
