@@ -8,7 +8,7 @@ dotnet build tests/DshEngClass.Tests/DshEngClass.Tests.csproj -c Release -o bin 
 dotnet build tests/PrinoRix.Tests/PrinoRix.Tests.vbproj -c Release -o bin -nologo -v q -clp:NoSummary
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 cd bin
-args=(mono "$runner" DshEngClass.Tests.dll PrinoRix.Tests.dll -noshadow -parallel none)
+args=(mono "$runner" DshEngClass.Tests.dll PrinoRix.Tests.dll -noshadow -parallel none -appdomains denied)
 export MONO_IOMAP=all
 if [ -n "${DISPLAY:-}" ]; then
   "${args[@]}"

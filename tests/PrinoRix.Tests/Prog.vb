@@ -10,7 +10,7 @@ Imports PrinoRix.PrinoRix
 ''' and their texts kept. The host stand-in runs as a process.
 ''' </summary>
 Public Class Prog
-    Public Shared ReadOnly BinDir As String = AppDomain.CurrentDomain.BaseDirectory
+    Public Shared ReadOnly BinDir As String = Path.GetDirectoryName(GetType(Prog).Assembly.Location)
     Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(BinDir, ".."))
     Public Shared ReadOnly Boxes As New List(Of String)
     ''' <summary>The button the user presses in an id or confirm dialog (formDLG, formDlgOkcancel), and the id typed.</summary>
