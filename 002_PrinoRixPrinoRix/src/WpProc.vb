@@ -246,7 +246,7 @@ Public Class WpProc
                     WinAPI.SendMessage(h_monitor, 3001, 2, port)
 
                     load_car_access_status = 2
-                    sv_class.set_id(8221)
+                    sv_class.set_id(8205)
                     sv_class.set_value(load_car_access_status)
 
                     ei = send_s6f11_wait(15816) ' CE送信

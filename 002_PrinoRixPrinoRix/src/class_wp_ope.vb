@@ -22,13 +22,13 @@ Public Class class_wp_ope
         '        // Working for formMonitor
         '        //-----------------------------------
         DshWpInfo.reset_end_reservation()
-        ' The monitor form is created once and reused on later starts.
-        If (f_monitor Is Nothing) Then
-            f_monitor = New formMonitor
-            fm.set_form_prop(f_monitor)
-            f_monitor.Show()
+        ' The monitor form (formMain.f_monitor, cleared when it closes) is reused while it is open.
+        If (formMain.f_monitor Is Nothing) Then
+            formMain.f_monitor = New formMonitor
+            fm.set_form_prop(formMain.f_monitor)
+            formMain.f_monitor.Show()
         End If
-        class_form_info.set_form_info(19, f_monitor)
+        class_form_info.set_form_info(19, formMain.f_monitor)
 
         ' Must run after f_monitor exists, because it sends messages to its handle.
         Call init_control_access()
@@ -61,11 +61,11 @@ Public Class class_wp_ope
         '        //-------------------------------------------------
         mode = 1
         DshWpInfo.set_control_mode(mode)
-        ' One DshSV is reused with set_id for 8235, 8221 and 8222, and all three get the value 1.
+        ' One DshSV is reused with set_id for 8194, 8221 and 8222, and all three get the value 1.
         ' It is disposed at the end.
-        Dim sv As New DshEngClass.DshSV(8235)
+        Dim sv As New DshEngClass.DshSV(8194)
         sv.set_value(mode)
-        WinAPI.SendMessage(f_monitor.Handle, 3013, mode, 0)
+        WinAPI.SendMessage(formMain.f_monitor.Handle, 3013, mode, 0)
 
         '        //-------------------------------------------------
         '            // update carrier count as 0 for sorting normal case
@@ -76,7 +76,7 @@ Public Class class_wp_ope
         sv.set_value(mode)
         sv.set_id(8222)
         sv.set_value(mode)
-        WinAPI.SendMessage(f_monitor.Handle, 3014, mode, 0)
+        WinAPI.SendMessage(formMain.f_monitor.Handle, 3014, mode, 0)
         '//------------------------------------------------
         sv.Dispose()
 
