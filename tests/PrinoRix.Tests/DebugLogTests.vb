@@ -23,7 +23,7 @@ Public Class DebugLogTests
 
     <Fact>
     Public Sub Class_counts_show_the_objects_made_and_disposed()
-        Dim p As Prog = Prog.Start()
+        Dim p As Prog = Prog.Engine()
         Try
             Dim d As formDebug = debug_window(p)
             Prog.Click(d, "btnClearAllCount")
@@ -38,13 +38,14 @@ Public Class DebugLogTests
             Assert.Matches("実績ｸﾗｽ表示>\s+DshTermMsg\s+new=\s+1", shown)
             Assert.DoesNotMatch("不一致表示>[^<]*DshTermMsg", shown)
         Finally
-            p.Close()
+            Prog.Click(p.fm, "btnDebug")
+            Prog.Click(CType(Prog.Member(p.fm, "f_debug"), Form), "btnClose")
         End Try
     End Sub
 
     <Fact>
     Public Sub Options_and_trace_flags_take_effect_and_are_restored_at_the_next_start()
-        Dim p As Prog = Prog.Start()
+        Dim p As Prog = Prog.Engine()
         Dim d As formDebug = debug_window(p)
         Try
             Prog.Click(d, "btnDisableAll")

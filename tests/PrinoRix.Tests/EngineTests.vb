@@ -19,7 +19,7 @@ Public Class EngineTests
             Assert.Equal(Color.Black, Prog.Lamp(p.fm, "lampHSMS"))
             Dim host As Process = Prog.HostStart(3)
             Assert.True(Prog.Wait(Function() Prog.Lamp(p.fm, "lampGEMconnection") = Color.Lime))
-            Assert.Equal(Color.Lime, Prog.Lamp(p.fm, "lampHSMS"))
+            Assert.True(Prog.Wait(Function() Prog.Lamp(p.fm, "lampHSMS") = Color.Lime))
             Assert.False(Prog.Enabled(p.fm, "btnEnable"))
             Assert.False(Prog.Enabled(p.fm, "btnCancel"))
             Assert.True(Prog.Enabled(p.fm, "btnDisable"))
@@ -113,10 +113,12 @@ Public Class EngineTests
         File.Delete(Path.Combine(Prog.BinDir, "ack.txt"))
         Dim p As Prog = Prog.Engine()
         Dim skip As Integer = Prog.Log().Length
-        Dim out As String = Prog.Host(0.5, "S1F15 W", "S1F17 W")
+        Dim out As String = Prog.Host(0.5, "S1F15 W")
         Assert.Contains("recv S1F16 <B 0>", out)
-        Assert.Contains("recv S1F18 <B 0>", out)
         Assert.True(Prog.WaitLog("S1F15 : Offline Request", skip))
+        Assert.Equal(0, control_state())
+        Assert.Contains("recv S1F18 <B 0>", Prog.Host(0.5, "S1F17 W"))
+        Assert.Equal(1, control_state())
 
         Prog.Click(p.fm, "btnAck")
         Dim ack As formAckSet = Prog.UI(Function() Application.OpenForms.OfType(Of formAckSet)().First())
@@ -140,6 +142,15 @@ Public Class EngineTests
             File.Delete(Path.Combine(Prog.BinDir, "ack.txt"))
         End Try
     End Sub
+
+    ''' <summary>SV 8194, the control state.</summary>
+    Private Shared Function control_state() As Integer
+        Dim v As Integer = -1
+        Using sv As New DshEngClass.DshSV(8194)
+            sv.get_value(v)
+        End Using
+        Return v
+    End Function
 
     Private Shared Function grid(ByVal ack As formAckSet) As DataGridView
         Return CType(Prog.Member(ack, "dgvAck"), DataGridView)

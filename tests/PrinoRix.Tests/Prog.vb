@@ -127,6 +127,7 @@ Public Class Prog
         Dim p As New Prog
         ' as in a new process: no second-start error left from another instance
         GetType(formMain).GetField("sys_err", ALL).SetValue(Nothing, 0)
+        formDebug.close_enable = False
         UI(Sub()
                p.fm = New formMain()
                p.fm.Show()
@@ -140,6 +141,8 @@ Public Class Prog
     Public Sub Close()
         ' the program's Shared state as this instance's own process has it
         GetType(formMain).GetField("sys_err", ALL).SetValue(Nothing, sys_err)
+        If running Is Me Then running = Nothing
+        If sys_err = 0 AndAlso Not Enabled(fm, "btnStart") Then Click(fm, "btnStop")
         UI(Sub() fm.Close())
         If Wait(Function() UI(Function() fm.IsDisposed), 5000) Then
             GetType(formMain).GetField("app_mutex", ALL).SetValue(Nothing, mutex)
