@@ -3,6 +3,7 @@ namespace Win32Helper
 {
     using System;
     using System.Reflection;
+    using System.Threading;
     using System.Windows.Forms;
 
     public static class Window
@@ -23,7 +24,26 @@ namespace Win32Helper
                 wndproc.Invoke(c, args);
                 return (long)((Message)args[0]).Result;
             };
-            return c.InvokeRequired ? (long)c.Invoke(run) : run();
+            if (!c.InvokeRequired)
+            {
+                ui = Thread.CurrentThread;
+                return run();
+            }
+            // Windows hands a message sent from another thread to the window's thread also while
+            // that thread waits (an STA wait for a lock pumps it); Mono's waits do not. When the
+            // window's thread stays in a wait, the message is run for it on this thread.
+            int taken = 0;
+            long result = 0;
+            Action once = () => { if (Interlocked.Exchange(ref taken, 1) == 0) result = run(); };
+            IAsyncResult r = c.BeginInvoke(once);
+            while (!r.AsyncWaitHandle.WaitOne(100))
+                if (ui != null && (ui.ThreadState & ThreadState.WaitSleepJoin) != 0
+                    && Interlocked.Exchange(ref taken, 1) == 0)
+                    return run();
+            return result;
         }
+
+        /// <summary>The thread the windows run on, once a message was sent on it.</summary>
+        private static Thread ui;
     }
 }
