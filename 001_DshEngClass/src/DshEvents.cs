@@ -273,7 +273,7 @@ namespace DshEngClass
             DshV_Value v;
             if (fmt == DshMsgConst.L)
             {
-                uint[] ids = new uint[Math.Max(size, 0)];
+                uint[] ids = new uint[Math.Max(eng_api.EngGetVListVid(vid, new uint[1], 0), 0)];
                 int n = Math.Min(eng_api.EngGetVListVid(vid, ids, ids.Length), ids.Length);
                 n = Math.Max(n, 0);
                 v = new DshV_Value(vid, fmt, n, IntPtr.Zero, n);
@@ -409,8 +409,8 @@ namespace DshEngClass
     /// </summary>
     internal static class DshNotify
     {
-        /// <summary>send_wait's status when no end came within WAIT_MS.</summary>
-        internal const int ERR_WAIT_TIMEOUT = -1;
+        /// <summary>send_wait's status when no end came within WAIT_MS (the engine's T3 code).</summary>
+        internal const int ERR_WAIT_TIMEOUT = -3;
         private const int WAIT_MS = 60000;
 
         private static readonly Dictionary<uint, Func<int, uint, int>> pending =
