@@ -70,6 +70,14 @@ Public Class EventTests
             logs(skip, "42. =   254 TestList", "name = SubstAtSource", "rpcount = 2", "1.  rpid=15857 SubstReport",
                  "1. rpid = 15857  SubstReport", "2. vid =8209  SubstProcState")
             Assert.Matches("ceed get \(on/off\) -+\s+\S+ \S+ \*\* ceid = 15799 SubstAtSource\s+\S+ \S+     OFF(.|\n)*ceed get(.|\n)*    ON", Prog.Log().Substring(skip))
+
+            Prog.SetIndex(w, "cbCeDisp", 0)             ' 簡単 here, 詳細 in the main window: no reports
+            skip = Prog.Log().Length
+            Prog.Click(w, "btnGetContent")
+            Prog.Click(w, "btnCount")
+            logs(skip, "ceid      = 15799  SubstAtSource", "rp_count = 2")
+            Assert.DoesNotContain("rp count", Prog.Log().Substring(skip))
+            Prog.SetIndex(w, "cbCeDisp", 1)
         Finally
             close(w)
         End Try
@@ -259,13 +267,16 @@ Public Class EventTests
     End Sub
 
     <Fact>
-    Public Sub Continuous_S5F1_sends_alarm_after_alarm_until_stopped()
+    Public Sub Continuous_S5F1_sends_alarm_after_alarm_until_stopped_and_goes_on_after_a_failed_send()
         Dim p As Prog = Prog.Engine()
         Dim w As formAL = open(Of formAL)(p, "btnAl")
         Try
-            Dim host As Process = host_up(p, 3)
+            Assert.True(Prog.Wait(Function() Prog.Lamp(p.fm, "lampHSMS") = Color.Black))
+            Dim skip As Integer = Prog.Log().Length
             Prog.SetIndex(w, "cbAlid", 0)
             Prog.Click(w, "btnContS5F1")
+            logs(skip, "NotifyAlarmCallback() end_status = -2")
+            Dim host As Process = host_up(p, 3)
             Assert.True(Prog.Wait(Function() count(w, "txtS5F1Count") >= 3))
             Prog.Click(w, "btnContS5F1")
             Assert.Matches("(?s)<U4 1> <A ""Temperature over"">.*<U4 101> .*<U4 102> ", Prog.HostOut(host))
