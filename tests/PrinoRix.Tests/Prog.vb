@@ -242,3 +242,17 @@ Public Class Prog
         Return HostOut(HostStart(wait, msgs))
     End Function
 End Class
+
+''' <summary>The program tests run one after another; at their end the shared program is closed.</summary>
+<CollectionDefinition("program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of ProgramEnd)
+End Class
+
+Public Class ProgramEnd
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Prog.Start().Close()
+    End Sub
+End Class
