@@ -1,7 +1,6 @@
 Imports System.Drawing
 Imports System.IO
 Imports System.Text.RegularExpressions
-Imports System.Threading
 Imports PrinoRix.PrinoRix
 
 ''' <summary>Issue 6: the PP, FPP and RCP windows (S7, S15) and the host's S7F1/F3/F23, S15F3/F5/F13/F17.</summary>
@@ -274,8 +273,9 @@ Public Class ProcessProgramTests
         End Try
     End Sub
 
-    ''' <summary>Starts the host stand-in for wait seconds and waits until it is selected.</summary>
+    ''' <summary>Starts the host stand-in for wait seconds, once the last one has gone, and waits until it is selected.</summary>
     Private Shared Function HostUp(ByVal wait As Double) As Process
+        Assert.True(Prog.Wait(Function() Prog.Lamp(formid.fm, "lampHSMS") = Color.Black))
         Dim host As Process = Prog.HostStart(wait)
         Assert.True(Prog.Wait(Function() Prog.Lamp(formid.fm, "lampHSMS") = Color.Lime))
         Return host
@@ -293,17 +293,18 @@ Public Class ProcessProgramTests
     End Function
 
     ''' <summary>
-    ''' Waits until the log after skip holds text, then until the log is quiet: a reply's callback
-    ''' that still logs while the window logs from the UI thread waits for DshLog's lock forever.
+    ''' Waits until the log after skip holds the lines of text (joined with vbLf) in this order;
+    ''' lines of another thread may come between them.
     ''' </summary>
     Private Shared Function Logged(ByVal text As String, ByVal skip As Integer) As Boolean
-        If Not Prog.Wait(Function() ProcessProgramTests.Text(skip).Contains(text)) Then Return False
-        Dim n As Integer
-        Do
-            n = Prog.Log().Length
-            Thread.Sleep(300)
-        Loop While Prog.Log().Length <> n
-        Return True
+        Dim want() As String = text.Split(CChar(vbLf))
+        Return Prog.Wait(Function()
+                             Dim k As Integer = 0
+                             For Each l As String In ProcessProgramTests.Text(skip).Split(CChar(vbLf))
+                                 If k < want.Length AndAlso l = want(k) Then k += 1
+                             Next
+                             Return k = want.Length
+                         End Function)
     End Function
 
     ''' <summary>Types a code into the row's Ack cell, as the user does.</summary>
