@@ -18,7 +18,8 @@ Namespace DshDgvLib
             Me.n_clm = n_clm
             Me.row_count = row_count
             Me.char_size = char_size
-            Me.row_height = row_height
+            ' rows no lower than the grid's own default for its font: Mono draws no text in a lower cell
+            Me.row_height = Math.Max(row_height, dgv.RowTemplate.Height)
             Me.max_visible_rows = max_visible_rows
             dgv.ReadOnly = True
             dgv.AllowUserToAddRows = False
@@ -26,7 +27,7 @@ Namespace DshDgvLib
             dgv.AllowUserToResizeRows = False
             dgv.RowHeadersVisible = False
             dgv.ColumnCount = n_clm
-            dgv.RowTemplate.Height = row_height
+            dgv.RowTemplate.Height = Me.row_height
         End Sub
 
         ''' <summary>
