@@ -191,7 +191,7 @@ Public Class VariableTests
             For Each s As String In {"traceid      = TR-W", "dsper        = 00000100", "total_sample = 2", "group size   = 2", "svid_count   = 2", "Pressure", "Speed"}
                 Assert.Contains(s, got)
             Next
-            Dim host As Process = Prog.HostStart(3.5)
+            Dim host As Process = Prog.HostStart(3.5, "sleep 0")
             Assert.True(Prog.Wait(Function() Prog.Lamp(p.fm, "lampHSMS") = Color.Lime))
             Assert.Contains("enable() ei = 0", Press(f, "btnEnable"))
             Dim out As String = Prog.HostOut(host)
