@@ -49,6 +49,7 @@ Public Class DebugLogTests
         Dim d As formDebug = debug_window(p)
         Try
             Prog.Click(d, "btnDisableAll")
+            If Prog.UI(Function() CType(Prog.Member(d, "ckGemLibSendQ"), CheckBox).Checked) Then Prog.Click(d, "ckGemLibSendQ")
             Prog.Click(d, "ckGemLibSendQ")
             Assert.Equal(2, DshEngClass.DshEngine.engine_debug_mode)
             Prog.Click(d, "ckClassLogN")                ' new / dispose trace text to debug.log

@@ -227,7 +227,10 @@ Public Class Prog
         Next
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
-        Return Process.Start(psi)
+        psi.RedirectStandardInput = True
+        Dim p As Process = Process.Start(psi)
+        p.StandardInput.Close()                     ' no messages from stdin
+        Return p
     End Function
 
     Public Shared Function HostOut(ByVal p As Process) As String

@@ -4,15 +4,6 @@ Imports PrinoRix.PrinoRix
 ''' <summary>Issue 4: the EC, SV, DV and V windows, the grid, traces (S2F23, S6F1) and limits (S2F45).</summary>
 <Collection("program")>
 Public Class VariableTests
-    Implements IClassFixture(Of VariableTests.Done)
-
-    ''' <summary>After the last test: the shared program is closed, so the test process can end.</summary>
-    Public Class Done
-        Implements IDisposable
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Prog.Start().Close()
-        End Sub
-    End Class
 
     ''' <summary>Opens a window of the main window by its button.</summary>
     Private Shared Function Open(ByVal p As Prog, ByVal button As String, ByVal form As String) As Form
