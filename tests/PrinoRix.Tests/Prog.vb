@@ -13,7 +13,7 @@ Public Class Prog
     Public Shared ReadOnly BinDir As String = Path.GetDirectoryName(GetType(Prog).Assembly.Location)
     Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(BinDir, ".."))
     Public Shared ReadOnly Boxes As New List(Of String)
-    ''' <summary>The button the user presses in an id or confirm dialog (formDLG, formDlgOkcancel), and the id typed.</summary>
+    ''' <summary>The button the user presses in a confirm dialog (formDlgOkcancel), or in an id dialog (formDLG) once DlgText, the id typed, is set.</summary>
     Public Shared DlgAnswer As String = "btnOK"
     Public Shared DlgText As String = Nothing
     Private Shared ui_ctl As Control
@@ -61,8 +61,8 @@ Public Class Prog
             Thread.Sleep(200)
             ui_ctl.BeginInvoke(New Action(Sub()
                                           For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                              If DlgAnswer IsNot Nothing AndAlso (TypeOf f Is formDLG OrElse TypeOf f Is formDlgOkcancel) Then
-                                                  If DlgText IsNot Nothing AndAlso TypeOf f Is formDLG Then CType(Member(f, "txtMsg"), Control).Text = DlgText
+                                              If TypeOf f Is formDlgOkcancel OrElse (TypeOf f Is formDLG AndAlso DlgText IsNot Nothing) Then
+                                                  If TypeOf f Is formDLG Then CType(Member(f, "txtMsg"), Control).Text = DlgText
                                                   CType(Member(f, DlgAnswer), Button).PerformClick()
                                               End If
                                               If f.GetType().Name = "MessageBoxForm" Then
