@@ -7,11 +7,10 @@ Public Class formMonitor
     Public load_port As Integer = 1         ' current load-port No
 
     ''' <summary>
-    ''' This runs on form load and again on every btnConfirm click. Each run repositions the window,
-    ''' re-registers it, resets the monitor state to 0, disables the control buttons and clears the
-    ''' alarm and terminal message.
+    ''' This runs on form load. It positions the window, registers it, sets the monitor state to 0,
+    ''' disables the control buttons and clears the alarm and terminal message.
     ''' </summary>
-    Private Sub formEqSim_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, btnConfirm.Click
+    Private Sub formEqSim_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Top = 0                          ' Top
         fm = formMain.fm                    ' Mainform
         ' This places the window at the top of the screen, directly to the right of the main form.
@@ -87,7 +86,7 @@ Public Class formMonitor
         btnLoadEnd.Enabled = f
         btnVerifyId.Enabled = f
         btnSlotMap.Enabled = f
-        btnProcStart.Enabled = f
+        btnCloseFoup.Enabled = f
         btnProcEnd.Enabled = f
         btnUnload.Enabled = f
         btnOpenFoup.Enabled = f
@@ -414,7 +413,7 @@ Public Class formMonitor
         WinAPI.SendMessage(Me.Handle, 3014, mode, 0)
     End Sub
 
-    Private Sub btnReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConfirm.Click
         txtAlarm.Text = ""                      ' Alarm state
         txtTMsg.Text = ""                       ' Terminal Message
     End Sub
