@@ -778,6 +778,18 @@ namespace DshEngClass
             if (ret < 0) return ret;
             return send(trid, ref msg, buff);
         }
+
+        /// <summary>The reply to a pod action.</summary>
+        public int response(uint trid, ref TPACT_INFO info, DshCarActionRsp rsp)
+        {
+            TCACT_ERR_INFO err = DshCarLib.cact_err(rsp.caack, rsp.list);
+            DSHMSG msg = new DSHMSG();
+            byte[] buff = new byte[BUFF_SIZE];
+            int ret = eng_lib.DshMakeS3F17ResponsePod(ref info, ref err, ref msg, buff, BUFF_SIZE);
+            eng_lib.DshFreeTCACT_ERR_INFO(ref err);
+            if (ret < 0) return ret;
+            return send(trid, ref msg, buff);
+        }
     }
 
     /// <summary>S3F24 Port Group Action Acknowledge</summary>

@@ -120,9 +120,13 @@ namespace DshEngClass
         private static void send_text(string text)
         {
             if (trace_form_handle == IntPtr.Zero) return;
-            IntPtr p = Marshal.StringToCoTaskMemAnsi(text);
-            try { eng_lib.SendMessage(trace_form_handle, trace_WM, p, IntPtr.Zero); }
-            finally { Marshal.FreeCoTaskMem(p); }
+            // The entry, then a bare line break that the window writes unstamped to end its line.
+            foreach (string t in new[] { text, "\r\n" })
+            {
+                IntPtr p = Marshal.StringToCoTaskMemAnsi(t);
+                try { eng_lib.SendMessage(trace_form_handle, trace_WM, p, IntPtr.Zero); }
+                finally { Marshal.FreeCoTaskMem(p); }
+            }
         }
     }
 }

@@ -97,11 +97,22 @@ namespace DshEngClass
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TPACT_INFO
     {
+        public uint dataid;
+        public IntPtr paction;
+        public int action_index;
+        public IntPtr podid;
+        public int ptn;
+        public int attr_count;
+        public IntPtr attr_list;        // TPACT_PARA*[]
     }
 
+    /// <summary>A pod attribute: attrdata as in TRTC_ATTR_INFO, by attr_index.</summary>
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TPACT_PARA
     {
+        public IntPtr attrid;
+        public int attr_index;
+        public IntPtr attrdata;
     }
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]

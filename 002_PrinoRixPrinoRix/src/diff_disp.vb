@@ -151,8 +151,8 @@ Friend Class disp_ce_info
 
         OutLog("  ceid      = " + info.ceid.ToString + "  " + c.name)
 
-        ' In formCE's mode 0 only the header and the ceid line are printed, not the reports.
-        If formCE.disp_ce_mode = 0 Then Exit Sub
+        ' In mode 0 only the header and the ceid line are printed, not the reports.
+        If formid.fm.get_s6f11_disp_mode = 0 Then Exit Sub
 
         Dim vc As Integer
         rp_count = info.count

@@ -695,12 +695,12 @@ Public Class formDebug
                 wtime = System.DateTime.Now
                 s = wtime.ToString("HH:mm:ss.fff") & " "
                 str = Marshal.PtrToStringAnsi(pString)
-                If opt_class_logD = True Then
+                ' The on-screen copy carries the stamp, e.g. "14:03:07.125 "; OutLog ends its lines.
+                If opt_class_logD = True AndAlso str <> vbCrLf Then
                     OutLog(s & str)
                 End If
-                ' A bare line break gets no timestamp, so blank lines reach the file as plain
-                ' breaks. The on-screen copy above always carries the stamp, e.g.
-                ' "14:03:07.125 ".
+                ' A bare line break gets no timestamp, so line ends reach the file as plain
+                ' breaks.
                 If str = vbCrLf OrElse str = vbCr & vbCrLf Then
                     s = ""
                 End If

@@ -831,9 +831,9 @@ Public Class formMain
     Private Shared cback_disable As New DshCallback.callback_disable(AddressOf callback_disable)
 
     Private Sub btnFocusLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFocusLog.Click
-        ' Focusing the log and then this form brings the log window forward while input stays
-        ' here.
-        fLog.Focus()
+        ' Raising the log and then focusing this form brings the log window forward while input
+        ' stays here.
+        fLog.BringToFront()
         Me.Focus()
     End Sub
 

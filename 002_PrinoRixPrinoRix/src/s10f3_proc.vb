@@ -15,6 +15,13 @@ Class s10f3_proc
 		ei = tm.decode(smsg)
 		If ei = 0 Then
 			disp_DshTMsg.disp_DshTermMsg(tm)
+			' An open monitor shows the text in its 端末ﾒｯｾｰｼﾞ box; the ANSI copy is freed as soon as
+			' SendMessage returns, so the monitor copies it while handling message 3015.
+			If DshWpInfo.wp_monitor IsNot Nothing Then
+				Dim wp_tmsg As IntPtr = System.Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(tm.text)
+				WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, wm_msg.WM_term_msg, wp_tmsg, 0)
+				System.Runtime.InteropServices.Marshal.FreeCoTaskMem(wp_tmsg)
+			End If
 		Else
 			OutLog(" !! S10F3 decode error")
 			code = 1

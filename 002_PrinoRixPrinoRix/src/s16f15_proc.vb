@@ -28,6 +28,9 @@ Class s16f15_proc
 			If req_class.count > 0 Then
 				For i = 0 To req_class.count - 1
 					disp_prj_info.disp_DshPrj(req_class.list(i))
+					' Each job is stored as S16F11 stores its one job.
+					ei = req_class.list(i).set()
+					OutLog("  S16F15 set ei=" & ei.ToString())
 				Next
 			End If
 

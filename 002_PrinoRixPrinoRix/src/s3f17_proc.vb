@@ -53,7 +53,7 @@ Friend Class s3f17_proc
           S3F17_ProceedWithCarrier(info)
         Case Else
           OutLog("  ??? action 不明")
-          rsp.caack = 1
+          ack = 1
       End Select
 
       If ack = 0 Then
@@ -266,10 +266,59 @@ Friend Class s3f17_proc
   Public Shared Sub s3f17_PodAction(ByVal trid As UInteger, _
                                     ByRef smsg As DshEngClass.DSHMSG)
 
+    OutLog("  S3F17 : Pod Action Control")
+
+    Dim ret, ack As Integer
+    Dim rsp As DshEngClass.DshCarActionRsp
+    Dim rsp2 As DshEngClass.DshS3F18Response
+    Dim info As DshEngClass.TPACT_INFO = New DshEngClass.TPACT_INFO
+
+    ret = DshEngClass.eng_lib.DshDecodeS3F17_Pod(smsg, info)
+
+    If ret = 0 Then
+      ack = PodActionProc(info)
+      rsp = New DshEngClass.DshCarActionRsp(ack)
+    Else
+      ack = 1
+      rsp = New DshEngClass.DshCarActionRsp(ack)
+      rsp.add_error(99, "Msg Format Error")
+    End If
+
+    rsp2 = New DshEngClass.DshS3F18Response
+    ret = rsp2.response(trid, info, rsp)
+
+    DshEngClass.eng_lib.DshFreeTPACT_INFO_ALL(info)
+
   End Sub
   '-------------------------------------------}
 
   Private Shared Function PodActionProc(ByRef info As DshEngClass.TPACT_INFO) As Integer
+
+    Dim i As Integer
+
+    OutLog("  dataid=" + info.dataid.ToString)
+    OutLog("  action=" + System.Runtime.InteropServices.Marshal.PtrToStringAnsi(info.paction))
+    OutLog("  podid=" + System.Runtime.InteropServices.Marshal.PtrToStringAnsi(info.podid))
+    OutLog("  ptn=" + info.ptn.ToString)
+    OutLog("  attr_count=" + info.attr_count.ToString)
+
+    If info.attr_count > 0 Then
+      Dim list(info.attr_count - 1) As IntPtr
+      System.Runtime.InteropServices.Marshal.Copy(info.attr_list, list, 0, info.attr_count)
+      For i = 0 To info.attr_count - 1
+        Dim para As DshEngClass.TPACT_PARA = _
+          DirectCast(System.Runtime.InteropServices.Marshal.PtrToStructure(list(i), _
+          GetType(DshEngClass.TPACT_PARA)), DshEngClass.TPACT_PARA)
+        ' A pod attribute is read as S3F35's are.
+        Dim attr As New DshEngClass.TRTC_ATTR_INFO
+        attr.attrid = para.attrid
+        attr.attr_index = para.attr_index
+        attr.attrdata = para.attrdata
+        disp_s3f35.disp_attr_info(attr)
+      Next
+    End If
+
+    Return formAckSet.get_ack_data(7)      's3f18(obj) control
 
   End Function
 

@@ -2,8 +2,8 @@
  * Engine stand-in, carriers / substrates / ports / reticles (issue 8): the carrier and substrate
  * tables the program fills (the CAR window, S3F17), the decoders of the host's S3F17, S3F23,
  * S3F25, S3F27, S3F35 and S14F19 and the makers of their replies S3F18, S3F24, S3F26, S3F28,
- * S3F36 and S14F20. The name tables (carrier actions and attributes, pod attributes, reticle
- * services and their parameters) and the default carrier capacity come from equip.cnf.
+ * S3F36 and S14F20. The name tables (carrier actions and attributes, pod actions and attributes,
+ * reticle services and their parameters) and the default carrier capacity come from equip.cnf.
  */
 #include <stdio.h>
 #include <stdlib.h>
@@ -51,6 +51,11 @@ typedef struct { int caack; int err_count; TACCESS_ERR **err_list; } TACCESS_ERR
 typedef struct { int count; char **slotid; } TPACT_CONTENTMAP;
 typedef struct { int count; int *slotmap; } TPACT_SLOTMAP;
 typedef struct { char *attrid; int attr_index; void *attrdata; } TRTC_ATTR_INFO;
+typedef TRTC_ATTR_INFO TPACT_PARA;
+typedef struct {
+    uint32_t dataid; char *paction; int action_index; char *podid; int ptn;
+    int attr_count; TPACT_PARA **attr_list;
+} TPACT_INFO;
 typedef struct { char *ret_id; char *inst; int attr_count; TRTC_ATTR_INFO **attr_list; } TRTC_REMOVE_INST_INFO;
 typedef struct { char *ret_id; char *inst; } TRTC_PLACE_INST_INFO;
 typedef struct {
@@ -79,7 +84,7 @@ typedef struct {
 /* ---- name tables of equip.cnf: index -> name (and the SECS format for RTC_SP) ---- */
 #define MAX_NAMES 32
 typedef struct { char *name[MAX_NAMES]; int fmt[MAX_NAMES]; } names_t;
-static names_t ca_actions, ca_attrs, pod_attrs, rtc_services, rtc_sps;
+static names_t ca_actions, ca_attrs, pod_actions, pod_attrs, rtc_services, rtc_sps;
 static int default_capacity;
 
 static int name_index(names_t *t, const char *name)
@@ -202,6 +207,7 @@ static int cnf_names(int argc, char **argv, char *err, size_t errlen)
 {
     names_t *t = strcmp(argv[0], "CAR_ACTION") == 0 ? &ca_actions
                : strcmp(argv[0], "CAR_ATTR") == 0 ? &ca_attrs
+               : strcmp(argv[0], "POD_ACTION") == 0 ? &pod_actions
                : strcmp(argv[0], "POD_ATTR") == 0 ? &pod_attrs
                : strcmp(argv[0], "RTC_SERVICE") == 0 ? &rtc_services : &rtc_sps;
     int want = t == &rtc_sps ? 4 : 3, fmt = 0;
@@ -235,8 +241,8 @@ void DshFreeTSUBST_INFO(TSUBST_INFO *info);
 
 static void car_clear(void)
 {
-    names_t *t[] = { &ca_actions, &ca_attrs, &pod_attrs, &rtc_services, &rtc_sps };
-    for (int k = 0; k < 5; k++) {
+    names_t *t[] = { &ca_actions, &ca_attrs, &pod_actions, &pod_attrs, &rtc_services, &rtc_sps };
+    for (int k = 0; k < 6; k++) {
         for (int i = 0; i < MAX_NAMES; i++) free(t[k]->name[i]);
         memset(t[k], 0, sizeof *t[k]);
     }
@@ -254,6 +260,7 @@ __attribute__((constructor)) static void car_init(void)
     cnf_register("CAR_CAPACITY", cnf_capacity);
     cnf_register("CAR_ACTION", cnf_names);
     cnf_register("CAR_ATTR", cnf_names);
+    cnf_register("POD_ACTION", cnf_names);
     cnf_register("POD_ATTR", cnf_names);
     cnf_register("RTC_SERVICE", cnf_names);
     cnf_register("RTC_SP", cnf_names);
@@ -640,11 +647,21 @@ static int sr_value(sr_t *r, int *fmt, int *size, void **val)
 
 /* ======================== S3F17 / S3F18 ======================== */
 
-/* The stand-in knows no pod actions (E109): every S3F17 is a carrier action. */
+/* 1 (a pod) when the S3F17's action, L {DATAID, action, ...}, is a POD_ACTION of equip.cnf;
+   else 0 (a carrier, whose decoder also answers a body of another shape). */
 int DshGetS3F17ActionObjectIndex(DSHMSG *smsg)
 {
-    (void)smsg;
-    return 0;
+    sr_t r;
+    char *action;
+    int pod;
+    if (smsg == NULL) return 0;
+    sr_init(&r, smsg->buffer, smsg->length);
+    if (sr_list(&r) < 2 || sr_skip(&r) < 0 || !(action = sr_ascii(&r))) return 0;
+    ENG_LOCK();
+    pod = name_index(&pod_actions, action) >= 0;
+    ENG_UNLOCK();
+    free(action);
+    return pod;
 }
 
 void DshFreeTCACT_INFO(TCACT_INFO *info)
@@ -1053,6 +1070,42 @@ int DshMakeS3F35Response(TS3F36_ERR_INFO *e, DSHMSG *smsg, char *buff, int buff_
     sw_num(&w, F_U1, e->rpmack);
     sw_errs(&w, e->err_count, e->err_list);
     return put_reply(&w, 3, 36, smsg, buff, buff_size);
+}
+
+/* ======================== S3F17 pod actions / S3F18 ======================== */
+
+void DshFreeTPACT_INFO_ALL(TPACT_INFO *info)
+{
+    if (info == NULL) return;
+    free_rtc_attrs(info->attr_count, info->attr_list);
+    free(info->paction); free(info->podid);
+    memset(info, 0, sizeof *info);
+}
+
+/* L,5 {DATAID, PODACTION, PODID, PTN, L,n {L,2 {ATTRID, ATTRDATA}}}, the attributes as S3F35's */
+int DshDecodeS3F17_Pod(DSHMSG *smsg, TPACT_INFO *info)
+{
+    sr_t r;
+    if (smsg == NULL || info == NULL) return DSH_ERR_PARAM;
+    memset(info, 0, sizeof *info);
+    sr_init(&r, smsg->buffer, smsg->length);
+    if (sr_list(&r) != 5 || sr_uint(&r, &info->dataid) < 0 || !(info->paction = sr_ascii(&r))
+        || !(info->podid = sr_ascii(&r)) || sr_int(&r, &info->ptn) < 0
+        || rtc_attrs(&r, &info->attr_count, &info->attr_list) < 0 || !sr_at_end(&r)) {
+        DshFreeTPACT_INFO_ALL(info);
+        return DSH_ERR_PARAM;
+    }
+    ENG_LOCK();
+    info->action_index = name_index(&pod_actions, info->paction);
+    ENG_UNLOCK();
+    return 0;
+}
+
+/* The same S3F18 as a carrier action's. */
+int DshMakeS3F17ResponsePod(TPACT_INFO *info, TCACT_ERR_INFO *e, DSHMSG *smsg, char *buff, int buff_size)
+{
+    (void)info;
+    return make_cack(18, e, smsg, buff, buff_size);
 }
 
 /* ======================== S14F19 / S14F20 ======================== */

@@ -128,7 +128,7 @@ Public Class CarrierTests
                                           Prog.Host(0.5, S3F17("CarrierOut", "CAR17A", "")))
                       End Sub)
         Dim skip As Integer = Prog.Log().Length
-        Assert.Contains("recv S3F18 <L <U1 0> <L>>", Prog.Host(0.5, S3F17("FlyAway", "CAR17A", "")))
+        Assert.Contains("recv S3F18 <L <U1 1> <L <L <U2 1>", Prog.Host(0.5, S3F17("FlyAway", "CAR17A", "")))
         Assert.True(Prog.WaitLog("??? action 不明", skip))
         Assert.Equal(-5, New DshEngClass.DshCar().get("CAR17A"))
     End Sub
@@ -203,6 +203,24 @@ Public Class CarrierTests
                                            Prog.Host(0.5, "S3F27 W <L <U1 0> <L <U1 1>>>"))
                        End Sub)
         Assert.Equal("1", SV(8221))
+    End Sub
+
+    <Fact>
+    Public Sub S3F17_pod_action_is_logged_and_answers_the_ack_of_the_table_or_the_format_error()
+        Prog.Engine()
+        Dim skip As Integer = Prog.Log().Length
+        Dim msg As String = "S3F17 W <L <U4 5> <A ""ProceedWithPod""> <A ""POD-01""> <U1 2> " &
+            "<L <L <A ""Capacity""> <U1 6>> <L <A ""ContentMap""> <L <A ""R1""> <A ""R2"">>> <L <A ""LocationID""> <A ""LP2"">>>>"
+        WithAck(7, 2, Sub() Assert.Contains("recv S3F18 <L <U1 2> <L>>", Prog.Host(0.5, msg)))
+        Assert.True(Prog.WaitLog("attrdata = LP2", skip))
+        Dim log As String = Prog.Log().Substring(skip)
+        For Each s In {"action_obj=1", "S3F17 : Pod Action Control", "dataid=5", "action=ProceedWithPod", "podid=POD-01",
+                       "ptn=2", "attr_count=3", "attrdata = 6", "slotid = R2"}
+            Assert.Contains(s, log)
+        Next
+        skip = Prog.Log().Length
+        Assert.Contains("recv S3F18 <L <U1 1> <L <L <U2 99> <A ""Msg Format Error"">>>>", Prog.Host(0.5, "S3F17 W <L <U4 6> <A ""PodOut""> <A ""POD-01"">>"))
+        Assert.True(Prog.WaitLog("S3F17 : Pod Action Control", skip))
     End Sub
 
     <Fact>

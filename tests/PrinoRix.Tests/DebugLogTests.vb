@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports PrinoRix.PrinoRix
 
 ''' <summary>Issue 10: the debug window (class counts, trace flags, options) and the log window.</summary>
@@ -19,6 +20,46 @@ Public Class DebugLogTests
         Prog.Click(p.fm, "btnTermMsg")
         Dim w As Form = Prog.UI(Function() Application.OpenForms.OfType(Of formS10F1)().First())
         Prog.Click(w, "btnCancel")
+    End Sub
+
+    <DllImport("libX11.so.6")> Private Shared Function XOpenDisplay(ByVal name As IntPtr) As IntPtr
+    End Function
+
+    <DllImport("libX11.so.6")> Private Shared Function XQueryTree(ByVal display As IntPtr, ByVal w As IntPtr, ByRef root As IntPtr,
+                                                                ByRef parent As IntPtr, ByRef children As IntPtr, ByRef count As Integer) As Integer
+    End Function
+
+    Private Shared ReadOnly display As IntPtr = XOpenDisplay(IntPtr.Zero)
+
+    ''' <summary>The place of a form's window among the screen's top windows, higher in front.</summary>
+    Private Shared Function stacking(ByVal f As Form) As Integer
+        Dim w As IntPtr = Prog.UI(Function() f.Handle)
+        Dim root, parent, children As IntPtr
+        Dim count As Integer
+        Do
+            XQueryTree(display, w, root, parent, children, count)
+            If parent = root Then Exit Do
+            w = parent
+        Loop
+        XQueryTree(display, root, root, parent, children, count)
+        Dim list(count - 1) As IntPtr
+        Marshal.Copy(children, list, 0, count)
+        Return Array.IndexOf(list, w)
+    End Function
+
+    <Fact>
+    Public Sub Log_front_brings_the_log_window_in_front_of_a_window_over_it()
+        Dim p As Prog = Prog.Engine()
+        Dim lg As Form = CType(Prog.Member(p.fm, "fLog"), Form)
+        Prog.Click(p.fm, "btnAck")
+        Dim ack As Form = Prog.UI(Function() Application.OpenForms.OfType(Of formAckSet)().First())
+        Try
+            Assert.True(Prog.Wait(Function() stacking(ack) > stacking(lg)))
+            Prog.Click(p.fm, "btnFocusLog")
+            Assert.True(Prog.Wait(Function() stacking(lg) > stacking(ack)))
+        Finally
+            Prog.UI(Sub() ack.Close())
+        End Try
     End Sub
 
     <Fact>
@@ -55,12 +96,16 @@ Public Class DebugLogTests
             Prog.Click(d, "ckClassLogN")                ' new / dispose trace text to debug.log
             open_close_window(p)
             Prog.Click(d, "btnEnableAll")
+            If Not Prog.UI(Function() CType(Prog.Member(d, "ckClassLogD"), CheckBox).Checked) Then Prog.Click(d, "ckClassLogD")
             open_close_window(p)
+            Assert.Contains("DshTermMsg : new", text(d, "txtLog"))      ' and to the memo, with no line of a bare stamp
+            Assert.DoesNotMatch("\.\d{3} \r", text(d, "txtLog"))
+            Prog.Click(d, "ckClassLogD")
             Prog.Click(d, "btnDisableAll")
             p.Close()
 
             Dim log As String = File.ReadAllText(Path.Combine(Prog.BinDir, "debug.log"))
-            Assert.Equal(1, System.Text.RegularExpressions.Regex.Matches(log, "DshTermMsg : new").Count)
+            Assert.Equal(1, System.Text.RegularExpressions.Regex.Matches(log, "\d\d\.\d{3} DshTermMsg : new\r\n\d\d:").Count)
             Assert.Contains("opt_eng_send_recv_log" & vbCrLf & "2", File.ReadAllText(Path.Combine(Prog.BinDir, "opt.txt")))
 
             DshEngClass.DshEngine.engine_debug_mode = 0

@@ -71,14 +71,14 @@ Public Class EventTests
                  "1. rpid = 15857  SubstReport", "2. vid =8209  SubstProcState")
             Assert.Matches("ceed get \(on/off\) -+\s+\S+ \S+ \*\* ceid = 15799 SubstAtSource\s+\S+ \S+     OFF(.|\n)*ceed get(.|\n)*    ON", Prog.Log().Substring(skip))
 
-            Prog.SetIndex(w, "cbCeDisp", 0)             ' 簡単 here, 詳細 in the main window: no reports
+            Prog.SetIndex(p.fm, "cbCeDisp", 0)          ' the main window's CE内容表示形式 簡単: no reports
             skip = Prog.Log().Length
             Prog.Click(w, "btnGetContent")
             Prog.Click(w, "btnCount")
             logs(skip, "ceid      = 15799  SubstAtSource", "rp_count = 2")
             Assert.DoesNotContain("rp count", Prog.Log().Substring(skip))
-            Prog.SetIndex(w, "cbCeDisp", 1)
         Finally
+            Prog.SetIndex(p.fm, "cbCeDisp", 1)
             close(w)
         End Try
     End Sub

@@ -171,6 +171,9 @@ Public Class JobTests
                 "<L <A ""PJ-2""> <B 14> <L <A ""M-1""> <A ""M-2"">> <L <U1 1> <A ""RCP001""> <L>> <BOOLEAN 0> <L>> " &
                 "<L <A ""PJ-3""> <B 13> <L <L <A ""CAR-B""> <L <U1 1>>>> <L <U1 1> <A ""RCP001""> <L>> <BOOLEAN 1> <L>>>>")
             Assert.Contains("recv S16F16 <L <L <A ""PJ-2""> <A ""PJ-3"">> <L <BOOLEAN 1> <L>>>", out)
+            For Each id As String In {"PJ-2", "PJ-3"}
+                Assert.Equal(0, New DshEngClass.DshPrj().get(id))
+            Next
 
             Dim skip As Integer = Prog.Log().Length
             out = Prog.Host(0.5, "S16F17 W <L <A ""PJ-1"">>")

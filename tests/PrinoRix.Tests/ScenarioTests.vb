@@ -290,7 +290,7 @@ Public Class ScenarioTests
     End Sub
 
     <Fact>
-    Public Sub The_monitor_switches_control_and_access_mode_and_shows_an_alarm()
+    Public Sub The_monitor_switches_control_and_access_mode_and_shows_an_alarm_and_a_terminal_message()
         Dim p As Prog = Prog.Engine()
         Dim h As New HostRun(p)
         Dim al As formAL = Nothing
@@ -313,8 +313,10 @@ Public Class ScenarioTests
             Prog.UI(Sub() CType(Prog.Member(al, "cbAlid"), ComboBox).SelectedItem = "AlarmTempOver")
             Prog.Click(al, "btnNAlarm")
             Assert.Equal("Temperature over", Text(m, "txtAlarm"))
+            h.Send("S10F3 W <L <B 1> <A ""to the monitor"">>", "recv S10F4 <B 0>")
+            Assert.Equal("to the monitor", Text(m, "txtTMsg"))
             Prog.Click(m, "btnConfirm")
-            Assert.Equal("", Text(m, "txtAlarm"))
+            Assert.Equal({"", ""}, {Text(m, "txtAlarm"), Text(m, "txtTMsg")})
             Assert.Equal({False, True, True}, {Prog.Enabled(m, "btnOnline"), Prog.Enabled(m, "btnOffline"), Prog.Enabled(m, "btnManual")})
         Finally
             If al IsNot Nothing Then Prog.UI(Sub() al.Close())
