@@ -4485,7 +4485,7 @@ namespace DshEngClass
         [DllImport("kernel32.dll")]
         public static extern int GetLastError();
 
-        [DllImport("Kernel32.Dll")]
+        [DllImport("Kernel32.Dll", EntryPoint="RtlMoveMemory")]
         public static extern void CopyMemory(
                 IntPtr outDest,
                 IntPtr inSrc,
