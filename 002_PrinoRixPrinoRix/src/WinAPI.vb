@@ -72,7 +72,7 @@ Public Class WinAPI
     ''' <summary>
     ''' Both buffers must hold at least inNumOfBytes bytes; the count is not checked.
     ''' </summary>
-    <System.Runtime.InteropServices.DllImport("Kernel32.Dll")> Public Shared Sub CopyMemory _
+    <System.Runtime.InteropServices.DllImport("Kernel32.Dll", EntryPoint:="RtlMoveMemory")> Public Shared Sub CopyMemory _
         (ByVal outDest As IntPtr, ByVal inSrc As IntPtr, ByVal inNumOfBytes As UInt32)
     End Sub
 End Class

@@ -3,7 +3,7 @@
  * Not the Windows API: a named mutex is an exclusive lock on a file in /tmp, held while the
  * handle is open (the system drops it when the process ends). When another process holds the
  * name, CreateMutex still returns a handle and GetLastError gives ERROR_ALREADY_EXISTS (183).
- * CopyMemory comes from Mono itself (its kernel32 dllmap).
+ * RtlMoveMemory (CopyMemory) comes from Mono itself (mapped in the dll.config files).
  */
 #include <fcntl.h>
 #include <stdint.h>
