@@ -1,5 +1,5 @@
 /*
- * Engine stand-in, carriers / substrates / ports / reticles (issue 8): the carrier and substrate
+ * Engine stand-in, carriers / substrates / ports / reticles: the carrier and substrate
  * tables the program fills (the CAR window, S3F17), the decoders of the host's S3F17, S3F23,
  * S3F25, S3F27, S3F35 and S14F19 and the makers of their replies S3F18, S3F24, S3F26, S3F28,
  * S3F36 and S14F20. The name tables (carrier actions and attributes, pod actions and attributes,

@@ -3,7 +3,7 @@ using System.Runtime.InteropServices;
 using DshEngClass;
 using Xunit;
 
-/// <summary>Issue 4: the value conversions of the variable windows, text to each format and back.</summary>
+/// <summary>The value conversions of the variable windows, text to each format and back.</summary>
 public class VariableTests
 {
     [Theory]

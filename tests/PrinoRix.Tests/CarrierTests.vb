@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports PrinoRix.PrinoRix
 
 ''' <summary>
-''' Issue 8: the CAR and Substrate windows, the host's carrier action (S3F17), port group and port
+''' The CAR and Substrate windows, the host's carrier action (S3F17), port group and port
 ''' actions (S3F23, S3F25), change access (S3F27), reticle transfer job (S3F35) and reticle action
 ''' (S14F19), each answered to the host stand-in.
 ''' </summary>

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 Imports PrinoRix.PrinoRix
 
-''' <summary>Issue 10: the debug window (class counts, trace flags, options) and the log window.</summary>
+''' <summary>The debug window (class counts, trace flags, options) and the log window.</summary>
 <Collection("program")>
 Public Class DebugLogTests
 

@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.IO
 Imports PrinoRix.PrinoRix
 
-''' <summary>Issue 3: the engine's start and stop, HSMS to the host, enable / cancel / disable, S1F15 / S1F17.</summary>
+''' <summary>The engine's start and stop, HSMS to the host, enable / cancel / disable, S1F15 / S1F17.</summary>
 <Collection("program")>
 Public Class EngineTests
 

@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.Text.RegularExpressions
 Imports PrinoRix.PrinoRix
 
-''' <summary>Issue 5: the CE, RP and AL windows, S6F11 / S5F1, and the message-send window.</summary>
+''' <summary>The CE, RP and AL windows, S6F11 / S5F1, and the message-send window.</summary>
 <Collection("program")>
 Public Class EventTests
 

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports PrinoRix.PrinoRix
 
-''' <summary>Issue 9: control jobs and process jobs (PRJ window, CJ window, S14F9/S14F11, S16F5/F11/F15/F17/F27).</summary>
+''' <summary>Control jobs and process jobs (PRJ window, CJ window, S14F9/S14F11, S16F5/F11/F15/F17/F27).</summary>
 <Collection("program")>
 Public Class JobTests
 

@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 Imports PrinoRix.PrinoRix
 
-''' <summary>Issue 6: the PP, FPP and RCP windows (S7, S15) and the host's S7F1/F3/F23, S15F3/F5/F13/F17.</summary>
+''' <summary>The PP, FPP and RCP windows (S7, S15) and the host's S7F1/F3/F23, S15F3/F5/F13/F17.</summary>
 <Collection("program")>
 Public Class ProcessProgramTests
 

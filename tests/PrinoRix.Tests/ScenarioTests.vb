@@ -4,7 +4,7 @@ Imports System.Reflection
 Imports System.Text
 Imports PrinoRix.PrinoRix
 
-''' <summary>Issue 10: the WP scenario (WP開始/停止/終了予約/状況表示), the monitor window and the HSMS log monitor.</summary>
+''' <summary>The WP scenario (WP開始/停止/終了予約/状況表示), the monitor window and the HSMS log monitor.</summary>
 <Collection("program")>
 Public Class ScenarioTests
 

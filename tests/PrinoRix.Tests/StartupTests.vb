@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>Issue 2: the program opens, refuses a second start, keeps the 情報復旧 choice.</summary>
+''' <summary>The program opens, refuses a second start, keeps the 情報復旧 choice.</summary>
 <Collection("program")>
 Public Class StartupTests
 

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports PrinoRix.PrinoRix
 
-''' <summary>Issue 7: terminal messages (S10), remote commands (S2F41, S2F49), spooling (S2F43, ｽﾌﾟｰﾙ情報).</summary>
+''' <summary>Terminal messages (S10), remote commands (S2F41, S2F49), spooling (S2F43, ｽﾌﾟｰﾙ情報).</summary>
 <Collection("program")>
 Public Class TerminalTests
 

@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports PrinoRix.PrinoRix
 
-''' <summary>Issue 4: the EC, SV, DV and V windows, the grid, traces (S2F23, S6F1) and limits (S2F45).</summary>
+''' <summary>The EC, SV, DV and V windows, the grid, traces (S2F23, S6F1) and limits (S2F45).</summary>
 <Collection("program")>
 Public Class VariableTests
 
