@@ -2,7 +2,7 @@ Imports PrinoRix.PrinoRix
 Imports System
 Imports System.Windows.Forms
 
-Imports Eng4Class64
+Imports DshEngClass
 
 Imports TYPE = System.Int32		'型差し替えに対応
 Namespace Global.PrinoRix
