@@ -33,7 +33,7 @@ Public Class DshLog
         Try
             Dim ptr As IntPtr = Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(str)
 
-            DshEngClass.eng_lib.SendMessage(h, 3001, ptr, 0)
+            DshEngClass.eng_lib.SendMessage(h, wm_msg.WM_log, ptr, 0)
 
             Runtime.InteropServices.Marshal.FreeCoTaskMem(ptr)
         Finally

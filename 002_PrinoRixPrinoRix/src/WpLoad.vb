@@ -147,7 +147,7 @@ Public Class WpLoad
 					If qmsg.code = 32768 Then
 						
 						System.Threading.Thread.Sleep(5000)
-						WinAPI.SendMessage(h_main, 3020, 1, 0)
+						WinAPI.SendMessage(h_main, wm_msg.WM_load_lamp, 1, 0)
 						
 						port = next_port
 						If next_port = 1 Then
@@ -155,14 +155,14 @@ Public Class WpLoad
 						Else
 							next_port = 1
 						End If
-						send_monitor_msg(3007, -1)
-						send_monitor_msg(3008, "")
-						send_monitor_msg(3009, "")
-						send_monitor_msg(3010, "")
-						send_monitor_msg(3011, "")
-						send_monitor_msg(3012, "")
-						send_monitor_msg(3029, 0)
-						send_monitor_msg(3020, port)
+						send_monitor_msg(wm_msg.WM_carid, -1)
+						send_monitor_msg(wm_msg.WM_rcpid, "")
+						send_monitor_msg(wm_msg.WM_prjid, "")
+						send_monitor_msg(wm_msg.WM_cjid, "")
+						send_monitor_msg(wm_msg.WM_usage, "")
+						send_monitor_msg(wm_msg.WM_location, "")
+						send_monitor_msg(wm_msg.WM_btnResetAll, 0)
+						send_monitor_msg(wm_msg.WM_btnLoad, port)
 						DshWpInfo.set_port(port)
 						
 						sv_class.set_id(8200)
@@ -202,8 +202,8 @@ Public Class WpLoad
 					
 				Case 2 ' ロード終了　搬入完了 物理的Carid取得可能
 					
-					send_monitor_msg(3021, 0)
-					WinAPI.SendMessage(h_monitor, 3001, 1, port)
+					send_monitor_msg(wm_msg.WM_btnLoadEnd, 0)
+					WinAPI.SendMessage(h_monitor, wm_msg.WM_dir, 1, port)
 					
 					send_monitor_pt_dock("???", " ", " ")
 					
@@ -227,13 +227,13 @@ Public Class WpLoad
 					carid = get_next_carid(loop_count)
 					DshWpInfo.set_carid(carid)
 					
-					send_monitor_msg(3022, 0)
+					send_monitor_msg(wm_msg.WM_btnVerifyId, 0)
 					send_monitor_pt_dock(carid, "", "")
 					
 					sv_class.set_id(8201)
 					sv_class.set_value(carid)
 					
-					send_monitor_msg(3007, loop_count)
+					send_monitor_msg(wm_msg.WM_carid, loop_count)
 					
 					ei = send_s6f11_wait(15794) ' CE送信
 					
@@ -251,8 +251,8 @@ Public Class WpLoad
 					If qmsg.code = 785 Then
 						
 						car_class = New DshEngClass.DshCar(carid)
-						send_monitor_msg(3012, car_class.location)
-						send_monitor_msg(3011, car_class.usage)
+						send_monitor_msg(wm_msg.WM_location, car_class.location)
+						send_monitor_msg(wm_msg.WM_usage, car_class.usage)
 						car_class.Dispose()
 						
 						load_port_association_status = 1
@@ -302,7 +302,7 @@ Public Class WpLoad
 					
 				Case 6 ' フープオープン完了
 					
-					send_monitor_msg(3023, 0)
+					send_monitor_msg(wm_msg.WM_btnOpenFoup, 0)
 					
 					ei = send_s6f11_wait(15797) ' CE送信
 					
@@ -317,7 +317,7 @@ Public Class WpLoad
 					
 				Case 7 ' スロットマップ照合開始
 					
-					send_monitor_msg(3024, 0)
+					send_monitor_msg(wm_msg.WM_btnSlotMap, 0)
 					
 					ei = send_s6f11_wait(15794) ' CE送信  wafer id
 					
@@ -341,7 +341,7 @@ Public Class WpLoad
 						Else
 							
 							set_state(100)
-							WinAPI.SendMessage(h_main, 3020, 0, 0)
+							WinAPI.SendMessage(h_main, wm_msg.WM_load_lamp, 0, 0)
 							disp_state(" SlotMap照合完了, ﾎｽﾄ Process Program待ち")
 							
 						End If
@@ -400,15 +400,15 @@ Public Class WpLoad
 		Dim ptr As IntPtr
 		
 		ptr = Marshal.StringToCoTaskMemAnsi(pt_txt)
-		WinAPI.SendMessage(h_monitor, 3030, ptr, port)
+		WinAPI.SendMessage(h_monitor, wm_msg.WM_txtPt, ptr, port)
 		Marshal.FreeCoTaskMem(ptr)
 		
 		ptr = Marshal.StringToCoTaskMemAnsi(dock_txt)
-		WinAPI.SendMessage(h_monitor, 3031, ptr, port)
+		WinAPI.SendMessage(h_monitor, wm_msg.WM_txtDock, ptr, port)
 		Marshal.FreeCoTaskMem(ptr)
 		
 		ptr = Marshal.StringToCoTaskMemAnsi(work_txt)
-		WinAPI.SendMessage(h_monitor, 3032, ptr, port)
+		WinAPI.SendMessage(h_monitor, wm_msg.WM_txtWork, ptr, port)
 		Marshal.FreeCoTaskMem(ptr)
 		
 	End Sub
@@ -419,7 +419,7 @@ Public Class WpLoad
 		
 		If DshWpInfo.get_monitor_state = -1 Then Exit Sub
 		ptr = Marshal.StringToCoTaskMemAnsi(str)
-		WinAPI.SendMessage(h_monitor, 3003, ptr, 0)
+		WinAPI.SendMessage(h_monitor, wm_msg.WM_state, ptr, 0)
 		Marshal.FreeCoTaskMem(ptr)
 		
 	End Sub

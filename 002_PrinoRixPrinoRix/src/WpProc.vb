@@ -116,7 +116,7 @@ Public Class WpProc
                 Case 101 ' IDLE状態
 
                     If qmsg.code = 3853 Then
-                        WinAPI.SendMessage(h_main, 3021, 1, 0)
+                        WinAPI.SendMessage(h_main, wm_msg.WM_proc_lamp, 1, 0)
                         port = DshWpInfo.get_port
                         carid = DshWpInfo.get_carid
                         send_monitor_pt_dock("", "", carid)
@@ -125,7 +125,7 @@ Public Class WpProc
 
                         sv_class.set_id(8226)
                         sv_class.set_value(rcpid)
-                        send_monitor_msg(3008, rcpid)
+                        send_monitor_msg(wm_msg.WM_rcpid, rcpid)
 
                         set_state(9)
                         disp_state(" Process Program Ready, ﾎｽﾄ Process Job待ち")
@@ -140,7 +140,7 @@ Public Class WpProc
 
                         sv_class.set_id(8227)
                         sv_class.set_value(prjid)
-                        send_monitor_msg(3009, prjid)
+                        send_monitor_msg(wm_msg.WM_prjid, prjid)
 
                         prj_state = "PRJOBPOOLED"
                         sv_class.set_id(8228)
@@ -171,7 +171,7 @@ Public Class WpProc
 
                         sv_class.set_id(8229)
                         sv_class.set_value(cjid)
-                        send_monitor_msg(3010, cjid)
+                        send_monitor_msg(wm_msg.WM_cjid, cjid)
 
                         sv_class.set_id(8230)
                         sv_class.set_value(cj_state)
@@ -191,7 +191,7 @@ Public Class WpProc
 
                 Case 12 ' Control Job Start
 
-                    send_monitor_msg(3025, 0)
+                    send_monitor_msg(wm_msg.WM_btnProcStart, 0)
 
                     cj_state = 3
                     sv_class.set_id(8230)
@@ -242,8 +242,8 @@ Public Class WpProc
 
                 Case 13 ' End Process Job
 
-                    send_monitor_msg(3026, 0)
-                    WinAPI.SendMessage(h_monitor, 3001, 2, port)
+                    send_monitor_msg(wm_msg.WM_btnProcEnd, 0)
+                    WinAPI.SendMessage(h_monitor, wm_msg.WM_dir, 2, port)
 
                     load_car_access_status = 2
                     sv_class.set_id(8205)
@@ -317,7 +317,7 @@ Public Class WpProc
                             error_abort("S6F11 send error CEID = CE_CJobDeleted")
                         Else
 
-                            WinAPI.SendMessage(h_main, 3021, 0, 0)
+                            WinAPI.SendMessage(h_main, wm_msg.WM_proc_lamp, 0, 0)
                             DshWpInfo.send_wp_msg(3, 32770, 0, 0, IntPtr.Zero, IntPtr.Zero)
                             disp_state(" CJ 削除完了, FOUP閉待ち")
                             set_state(101)
@@ -374,15 +374,15 @@ Public Class WpProc
         Dim ptr As IntPtr
 
         ptr = Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(pt_txt)
-        WinAPI.SendMessage(h_monitor, 3030, ptr, port)
+        WinAPI.SendMessage(h_monitor, wm_msg.WM_txtPt, ptr, port)
         Runtime.InteropServices.Marshal.FreeCoTaskMem(ptr)
 
         ptr = Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(dock_txt)
-        WinAPI.SendMessage(h_monitor, 3031, ptr, port)
+        WinAPI.SendMessage(h_monitor, wm_msg.WM_txtDock, ptr, port)
         Runtime.InteropServices.Marshal.FreeCoTaskMem(ptr)
 
         ptr = Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(work_txt)
-        WinAPI.SendMessage(h_monitor, 3032, ptr, port)
+        WinAPI.SendMessage(h_monitor, wm_msg.WM_txtWork, ptr, port)
         Runtime.InteropServices.Marshal.FreeCoTaskMem(ptr)
 
     End Sub
@@ -395,7 +395,7 @@ Public Class WpProc
             Exit Sub
         End If
         ptr = Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(str)
-        WinAPI.SendMessage(h_monitor, 3003, ptr, 0)
+        WinAPI.SendMessage(h_monitor, wm_msg.WM_state, ptr, 0)
         Runtime.InteropServices.Marshal.FreeCoTaskMem(ptr)
 
     End Sub

@@ -116,7 +116,7 @@ Public Class WpUnload
                 Case 102
                     If qmsg.code = 32770 Then
 
-                        WinAPI.SendMessage(h_main, 3022, 1, 0)
+                        WinAPI.SendMessage(h_main, wm_msg.WM_unload_lamp, 1, 0)
                         carid = DshWpInfo.get_carid
                         port = DshWpInfo.get_port
                         send_monitor_pt_dock("", carid, "")
@@ -129,7 +129,7 @@ Public Class WpUnload
 
                 Case 17
 
-                    send_monitor_msg(3027, 0)
+                    send_monitor_msg(wm_msg.WM_btnCloseFoup, 0)
 
                     ei = send_s6f11_wait(15828) ' CE送信
                     If ei <> 0 Then
@@ -157,7 +157,7 @@ Public Class WpUnload
                     End If
 
                 Case 18
-                    send_monitor_msg(3028, 0)
+                    send_monitor_msg(wm_msg.WM_btnUnload, 0)
 
                     send_monitor_pt_dock(carid, "", "")
 
@@ -183,18 +183,18 @@ Public Class WpUnload
                                 error_abort("S6F11 send error CEID = CE_LoadNotAssociated")
                             Else
 
-                                WinAPI.SendMessage(h_monitor, 3001, 0, port)
+                                WinAPI.SendMessage(h_monitor, wm_msg.WM_dir, 0, port)
                                 send_monitor_pt_dock("", "", "")
                                 disp_cycle_time()
 
                                 disp_state(" 搬出完了, Ready to load")
                                 set_state(102)
-                                WinAPI.SendMessage(h_main, 3022, 0, 0)
+                                WinAPI.SendMessage(h_main, wm_msg.WM_unload_lamp, 0, 0)
 
                                 If DshWpInfo.get_end_reservation() = 0 Then
                                     DshWpInfo.send_wp_msg(1, 32768, 0, 0, IntPtr.Zero, IntPtr.Zero)
                                 Else
-                                    WinAPI.SendMessage(h_main, 3013, 0, 0)
+                                    WinAPI.SendMessage(h_main, wm_msg.WM_wp_end, 0, 0)
                                     abort_flag = 1
                                 End If
 
@@ -242,15 +242,15 @@ Public Class WpUnload
 
 
         ptr = Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(pt_txt)
-        WinAPI.SendMessage(h_monitor, 3030, ptr, port)
+        WinAPI.SendMessage(h_monitor, wm_msg.WM_txtPt, ptr, port)
         Runtime.InteropServices.Marshal.FreeCoTaskMem(ptr)
 
         ptr = Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(dock_txt)
-        WinAPI.SendMessage(h_monitor, 3031, ptr, port)
+        WinAPI.SendMessage(h_monitor, wm_msg.WM_txtDock, ptr, port)
         Runtime.InteropServices.Marshal.FreeCoTaskMem(ptr)
 
         ptr = Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(work_txt)
-        WinAPI.SendMessage(h_monitor, 3032, ptr, port)
+        WinAPI.SendMessage(h_monitor, wm_msg.WM_txtWork, ptr, port)
         Runtime.InteropServices.Marshal.FreeCoTaskMem(ptr)
 
     End Sub
@@ -261,7 +261,7 @@ Public Class WpUnload
 
         If DshWpInfo.get_monitor_state() = -1 Then Exit Sub
         ptr = Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(str)
-        WinAPI.SendMessage(h_monitor, 3003, ptr, 0)
+        WinAPI.SendMessage(h_monitor, wm_msg.WM_state, ptr, 0)
         Runtime.InteropServices.Marshal.FreeCoTaskMem(ptr)
 
     End Sub
@@ -273,11 +273,11 @@ Public Class WpUnload
 
         st = DshEngClass.DshLib.StopPerformanceTimer(0).ToString & " sec"
         ptr = Runtime.InteropServices.Marshal.StringToCoTaskMemAnsi(st)
-        WinAPI.SendMessage(h_monitor, 3006, ptr, 0)
+        WinAPI.SendMessage(h_monitor, wm_msg.WM_cycle_time, ptr, 0)
         Runtime.InteropServices.Marshal.FreeCoTaskMem(ptr)
 
         DshWpInfo.bump_wp_count()
-        WinAPI.SendMessage(h_monitor, 3004, DshWpInfo.get_wp_count, 0)
+        WinAPI.SendMessage(h_monitor, wm_msg.WM_wp_count, DshWpInfo.get_wp_count, 0)
 
     End Sub
 

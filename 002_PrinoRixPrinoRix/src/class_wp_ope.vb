@@ -13,9 +13,9 @@ Public Class class_wp_ope
         h_wp = fm.Handle
         ' SendMessage is synchronous, so the main form has handled each of these messages before
         ' the next line runs.
-        WinAPI.SendMessage(h_wp, 3020, 0, 0)
-        WinAPI.SendMessage(h_wp, 3021, 0, 0)
-        WinAPI.SendMessage(h_wp, 3022, 0, 0)
+        WinAPI.SendMessage(h_wp, wm_msg.WM_load_lamp, 0, 0)
+        WinAPI.SendMessage(h_wp, wm_msg.WM_proc_lamp, 0, 0)
+        WinAPI.SendMessage(h_wp, wm_msg.WM_unload_lamp, 0, 0)
 
 
         '        //-----------------------------------
@@ -65,7 +65,7 @@ Public Class class_wp_ope
         ' It is disposed at the end.
         Dim sv As New DshEngClass.DshSV(8194)
         sv.set_value(mode)
-        WinAPI.SendMessage(formMain.f_monitor.Handle, 3013, mode, 0)
+        WinAPI.SendMessage(formMain.f_monitor.Handle, wm_msg.WM_control, mode, 0)
 
         '        //-------------------------------------------------
         '            // update carrier count as 0 for sorting normal case
@@ -76,7 +76,7 @@ Public Class class_wp_ope
         sv.set_value(mode)
         sv.set_id(8222)
         sv.set_value(mode)
-        WinAPI.SendMessage(formMain.f_monitor.Handle, 3014, mode, 0)
+        WinAPI.SendMessage(formMain.f_monitor.Handle, wm_msg.WM_access, mode, 0)
         '//------------------------------------------------
         sv.Dispose()
 

@@ -190,7 +190,7 @@ Public Class formAL
 				' The ANSI copy is freed as soon as SendMessage returns, so the receiver must copy
 				' the text while handling message 3016.
 				Dim wp_altx As IntPtr = Marshal.StringToCoTaskMemAnsi(obj_info.altx)
-				WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, 3016, wp_altx, 0)
+				WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, wm_msg.WM_alarm, wp_altx, 0)
 				Marshal.FreeCoTaskMem(wp_altx)
 			End If
 			obj_s5f1.Dispose()
@@ -216,9 +216,9 @@ Public Class formAL
 			s5f1_count += 1
 			' The count box is updated by WndProc (case 3007) on the form's thread rather than
 			' from this thread; 3008 steps cbAlid for the next loop send.
-			eng_lib.SendMessage(h_AL, 3007, 0, 0)
+			eng_lib.SendMessage(h_AL, wm_msg.WM_s5f1_count, 0, 0)
 			If s5f1_loop_flag = 1 Then
-				eng_lib.SendMessage(h_AL, 3008, 0, 0)
+				eng_lib.SendMessage(h_AL, wm_msg.WM_bump_alid_index, 0, 0)
 			End If
 		End If
 		s5f1_end_flag = 1
@@ -232,9 +232,9 @@ Public Class formAL
 		If end_status = 0 Then
 			disp_send_result(alid)
 			s5f1_count += 1
-			eng_lib.SendMessage(h_AL, 3007, 0, 0)
+			eng_lib.SendMessage(h_AL, wm_msg.WM_s5f1_count, 0, 0)
 			If s5f1_loop_flag = 1 Then
-				eng_lib.SendMessage(h_AL, 3008, 0, 0)
+				eng_lib.SendMessage(h_AL, wm_msg.WM_bump_alid_index, 0, 0)
 			End If
 		End If
 		s5f1_end_flag = 1
@@ -295,12 +295,12 @@ Public Class formAL
 	<PermissionSet(SecurityAction.Demand, Name:="FullTrust")>
 	Protected Overrides Sub WndProc(ByRef m As Message)
 		Select Case m.Msg
-			Case 3008
+			Case wm_msg.WM_bump_alid_index
 				bump_alid_index()
-			Case 3007
+			Case wm_msg.WM_s5f1_count
 				txtS5F1Count.Text = s5f1_count.ToString()
 			' Sent when the table form closes, so it can be opened again.
-			Case 3019
+			Case wm_msg.WM_dgv_tab
 				btnShowDgv.Enabled = True
 				f_dgv = Nothing
 		End Select

@@ -268,9 +268,9 @@ Public Partial Class formCE
             ' The worker thread and the callback do not touch controls. Message 3005 refreshes
             ' txtCount and 3006 advances cbCeid, and both are handled in WndProc on the form's
             ' thread.
-            SendMessage(formCE.h_CE, 3005, 0, 0) 'seq成功
+            SendMessage(formCE.h_CE, wm_msg.WM_s6f11_count, 0, 0) 'seq成功
             If (s6f11_loop_flag = 1) Then
-                SendMessage(formCE.h_CE, 3006, 0, 0) 'ceid選択へ
+                SendMessage(formCE.h_CE, wm_msg.WM_bump_ceid_index, 0, 0) 'ceid選択へ
             End If
         End If
         ' This is set even when ei is not 0, so a failed send does not stop the loop. Because
@@ -287,9 +287,9 @@ Public Partial Class formCE
         If (end_status = 0) Then
             disp_send_result(CUInt(ceid))
             s6f11_count = s6f11_count + 1
-            SendMessage(formCE.h_CE, 3005, 0, 0)
+            SendMessage(formCE.h_CE, wm_msg.WM_s6f11_count, 0, 0)
             If (s6f11_loop_flag = 1) Then
-                SendMessage(formCE.h_CE, 3006, 0, 0)  'ceid選択へ
+                SendMessage(formCE.h_CE, wm_msg.WM_bump_ceid_index, 0, 0)  'ceid選択へ
             End If
         End If
         s6f11_end_flag = 1
@@ -359,11 +359,11 @@ Public Partial Class formCE
     <System.Security.Permissions.PermissionSet(System.Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         Select Case m.Msg
-            Case 3006
+            Case wm_msg.WM_bump_ceid_index
                 bump_ceid_index()
-            Case 3005
+            Case wm_msg.WM_s6f11_count
                 txtCount.Text = s6f11_count.ToString()
-            Case 3019
+            Case wm_msg.WM_dgv_tab
                 btnShowDgv.Enabled = True
                 f_dgv = Nothing
         End Select

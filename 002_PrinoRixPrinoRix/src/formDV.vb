@@ -330,7 +330,7 @@ Partial Public Class formDV
     Select Case m.Msg
       ' On message 3019 the grid is treated as gone. The button is enabled again and f_dgv is
       ' cleared, so post_closing has nothing to flag.
-      Case 3019
+      Case wm_msg.WM_dgv_tab
         btnShowDgv.Enabled = True
         f_dgv = Nothing
     End Select

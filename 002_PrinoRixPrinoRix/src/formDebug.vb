@@ -51,7 +51,7 @@ Public Class formDebug
         ' These two values let the engine send trace text back to this window as message 3002,
         ' which WndProc handles.
         DshEngClass.DshDebug.trace_form_handle = Me.Handle
-        DshEngClass.DshDebug.trace_WM = 3002
+        DshEngClass.DshDebug.trace_WM = wm_msg.WM_trace_log
         ' An existing debug.log is appended to rather than overwritten.
         If File.Exists(log_file) = False Then
             strm = New StreamWriter(log_file)
@@ -690,7 +690,7 @@ Public Class formDebug
         Dim str As String
 
         Select Case m.Msg
-            Case 3002
+            Case wm_msg.WM_trace_log
                 pString = m.WParam
                 wtime = System.DateTime.Now
                 s = wtime.ToString("HH:mm:ss.fff") & " "

@@ -88,7 +88,7 @@ Public Class formLog
 
         Select Case (m.Msg)
 
-            Case 3001
+            Case wm_msg.WM_log
 
                 If ist = CM_PRINT Then Exit Select
 

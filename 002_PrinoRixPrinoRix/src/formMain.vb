@@ -125,11 +125,11 @@ Public Class formMain
 
         ' SendMessage to our own window runs WndProc synchronously; this turns the HSMS, GEM,
         ' load, process and unload lamps black before any engine exists.
-        WinAPI.SendMessage(h_main, 3003, 0, 0)
-        WinAPI.SendMessage(h_main, 3004, 0, 0)
-        WinAPI.SendMessage(h_main, 3020, 0, 0)
-        WinAPI.SendMessage(h_main, 3021, 0, 0)
-        WinAPI.SendMessage(h_main, 3022, 0, 0)
+        WinAPI.SendMessage(h_main, wm_msg.WM_hsms_state, 0, 0)
+        WinAPI.SendMessage(h_main, wm_msg.WM_comm_state, 0, 0)
+        WinAPI.SendMessage(h_main, wm_msg.WM_load_lamp, 0, 0)
+        WinAPI.SendMessage(h_main, wm_msg.WM_proc_lamp, 0, 0)
+        WinAPI.SendMessage(h_main, wm_msg.WM_unload_lamp, 0, 0)
 
         formAckSet.restore_ack_list()
 
@@ -309,16 +309,16 @@ Public Class formMain
         fm.OutLog("  ! enable callback() end_status = " & end_status.ToString & vbNewLine)
 
         If end_status = 0 Then
-            WinAPI.SendMessage(h_main, 3004, 1, 0)
-            WinAPI.SendMessage(h_main, 3017, BTN_ENABLE, 0)
-            WinAPI.SendMessage(h_main, 3017, BTN_CANCEL, 0)
-            WinAPI.SendMessage(h_main, 3017, BTN_DISABLE, 1)
+            WinAPI.SendMessage(h_main, wm_msg.WM_comm_state, 1, 0)
+            WinAPI.SendMessage(h_main, wm_msg.WM_btn, BTN_ENABLE, 0)
+            WinAPI.SendMessage(h_main, wm_msg.WM_btn, BTN_CANCEL, 0)
+            WinAPI.SendMessage(h_main, wm_msg.WM_btn, BTN_DISABLE, 1)
 
         Else
-            WinAPI.SendMessage(h_main, 3004, 0, 0)
-            WinAPI.SendMessage(h_main, 3017, BTN_ENABLE, 1)
-            WinAPI.SendMessage(h_main, 3017, BTN_CANCEL, 0)
-            WinAPI.SendMessage(h_main, 3017, BTN_DISABLE, 0)
+            WinAPI.SendMessage(h_main, wm_msg.WM_comm_state, 0, 0)
+            WinAPI.SendMessage(h_main, wm_msg.WM_btn, BTN_ENABLE, 1)
+            WinAPI.SendMessage(h_main, wm_msg.WM_btn, BTN_CANCEL, 0)
+            WinAPI.SendMessage(h_main, wm_msg.WM_btn, BTN_DISABLE, 0)
 
         End If
         Return 0
@@ -337,8 +337,8 @@ Public Class formMain
         btnStop.Enabled = False
         timer_hsms.Enabled = False
 
-        WinAPI.SendMessage(h_main, 3003, 0, 0)
-        WinAPI.SendMessage(h_main, 3004, 0, 0)
+        WinAPI.SendMessage(h_main, wm_msg.WM_hsms_state, 0, 0)
+        WinAPI.SendMessage(h_main, wm_msg.WM_comm_state, 0, 0)
 
         ' btnWpStart is disabled only while the load/process/unload scenario runs, so its three
         ' workers are stopped only in that case.
@@ -354,9 +354,9 @@ Public Class formMain
 
         DshWpInfo.init_WP_state()
 
-        WinAPI.SendMessage(h_main, 3020, 0, 0)
-        WinAPI.SendMessage(h_main, 3021, 0, 0)
-        WinAPI.SendMessage(h_main, 3022, 0, 0)
+        WinAPI.SendMessage(h_main, wm_msg.WM_load_lamp, 0, 0)
+        WinAPI.SendMessage(h_main, wm_msg.WM_proc_lamp, 0, 0)
+        WinAPI.SendMessage(h_main, wm_msg.WM_unload_lamp, 0, 0)
 
 
         ' Closes every window registered through set_form_info.
@@ -373,7 +373,7 @@ Public Class formMain
         ' lamps, 3013 scenario end, 3017 button enable. Every message still goes on to
         ' MyBase.WndProc.
         Select Case m.Msg
-            Case 3004
+            Case wm_msg.WM_comm_state
                 If m.WParam = 1 Then
                     lampGEMconnection.BackColor = Color.Lime
                     GEM_comm_state = 1
@@ -382,14 +382,14 @@ Public Class formMain
                     GEM_comm_state = 0
                 End If
 
-            Case 3003
+            Case wm_msg.WM_hsms_state
                 If m.WParam = 1 Then
                     lampHSMS.BackColor = Color.Lime
                 Else
                     lampHSMS.BackColor = Color.Black
                 End If
 
-            Case 3020
+            Case wm_msg.WM_load_lamp
                 ' wParam 0 gives black, 1 gives lime and any other value gives red; the same rule
                 ' applies to 3021 and 3022.
                 If m.WParam = 0 Then
@@ -402,7 +402,7 @@ Public Class formMain
                     End If
                 End If
 
-            Case 3021
+            Case wm_msg.WM_proc_lamp
                 If m.WParam = 0 Then
                     lampProc.BackColor = Color.Black
                 Else
@@ -413,7 +413,7 @@ Public Class formMain
                     End If
                 End If
 
-            Case 3022
+            Case wm_msg.WM_unload_lamp
                 If m.WParam = 0 Then
                     lampUnload.BackColor = Color.Black
                 Else
@@ -425,7 +425,7 @@ Public Class formMain
                 End If
 
 
-            Case 3013
+            Case wm_msg.WM_wp_end
                 btnWpStart.Enabled = True
                 btnWpStop.Enabled = False
                 btnLoadStop.Enabled = False
@@ -434,7 +434,7 @@ Public Class formMain
                 class_wp_ope.f_WpProc.stop_proc()
                 class_wp_ope.f_WpUnload.stop_unload()
 
-            Case 3017
+            Case wm_msg.WM_btn
                 Dim f As Boolean = True
                 ' lParam 0 disables the button chosen by wParam; any other value enables it.
                 If m.LParam = 0 Then f = False
@@ -817,10 +817,10 @@ Public Class formMain
         ' Only a successful disable changes the lamp and buttons; a failed one just leaves the log
         ' line.
         If end_status = 0 Then
-            WinAPI.SendMessage(h_main, 3004, 0, 0)
-            WinAPI.SendMessage(h_main, 3017, BTN_ENABLE, 1)
-            WinAPI.SendMessage(h_main, 3017, BTN_CANCEL, 0)
-            WinAPI.SendMessage(h_main, 3017, BTN_DISABLE, 0)
+            WinAPI.SendMessage(h_main, wm_msg.WM_comm_state, 0, 0)
+            WinAPI.SendMessage(h_main, wm_msg.WM_btn, BTN_ENABLE, 1)
+            WinAPI.SendMessage(h_main, wm_msg.WM_btn, BTN_CANCEL, 0)
+            WinAPI.SendMessage(h_main, wm_msg.WM_btn, BTN_DISABLE, 0)
 
         End If
 

@@ -148,61 +148,61 @@ Public Class formMonitor
         ' Custom window messages 3000 to 3032. WParam carries either an integer or a pointer to an
         ' ANSI string, and LParam selects the port or arrow pattern where it is used.
         Select Case m.Msg
-            Case 3000
+            Case wm_msg.WM_init
                 btn_control(False)
                 disp_car_direction(0, 1)
-            Case 3001
+            Case wm_msg.WM_dir
                 ' WParam is the direction (0 clear, 1 up, any other value down). LParam is the
                 ' pattern (1 work arrows, 2 obstacle arrows, anything else clears all four).
                 disp_car_direction(CInt(m.WParam), CInt(m.LParam))
-            Case 3002
-            Case 3007
+            Case wm_msg.WM_proc_info
+            Case wm_msg.WM_carid
                 pv = CInt(m.WParam)
                 ' The combo box holds three items from init_set, so WParam must be 0 to 2, or -1
                 ' to clear the selection. Any other value makes the assignment throw.
                 cbCarId.SelectedIndex = pv
-            Case 3008
+            Case wm_msg.WM_rcpid
                 ' PtrToStringAnsi copies the text during this call, so the sender's buffer only
                 ' has to stay valid until the message has been handled. A synchronous SendMessage
                 ' meets that.
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 txtPPID.Text = s
-            Case 3009
+            Case wm_msg.WM_prjid
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 txtPrjId.Text = s
-            Case 3010
+            Case wm_msg.WM_cjid
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 txtCjId.Text = s
-            Case 3011
+            Case wm_msg.WM_usage
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 txtUsage.Text = s
-            Case 3012
+            Case wm_msg.WM_location
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 txtLocation.Text = s
-            Case 3013
+            Case wm_msg.WM_control
                 pv = CInt(m.WParam)
                 set_control_mode(pv)
-            Case 3014
+            Case wm_msg.WM_access
                 pv = CInt(m.WParam)
                 set_access_mode(pv)
-            Case 3015
+            Case wm_msg.WM_term_msg
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 txtTMsg.Text = s
-            Case 3016
+            Case wm_msg.WM_alarm
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 txtAlarm.Text = s
-            Case 3003
+            Case wm_msg.WM_state
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 txtNote.Text = s
                 ' A state note from message 3003 also sounds an accept beep.
                 DshLib.BeepAccept()
-            Case 3006
+            Case wm_msg.WM_cycle_time
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 txtCTime.Text = s
-            Case 3004
+            Case wm_msg.WM_wp_count
                 pv = CInt(m.WParam)
                 txtCount.Text = pv.ToString()
-            Case 3020
+            Case wm_msg.WM_btnLoad
                 pv = CInt(m.WParam)
                 ' Any WParam other than 1 enables the port-2 load button.
                 If pv = 1 Then                      ' Load-1
@@ -210,28 +210,28 @@ Public Class formMonitor
                 Else
                     btnLoad2.Enabled = True
                 End If
-            Case 3021
+            Case wm_msg.WM_btnLoadEnd
                 btnLoadEnd.Enabled = True
-            Case 3022
+            Case wm_msg.WM_btnVerifyId
                 btnVerifyId.Enabled = True
-            Case 3023
+            Case wm_msg.WM_btnOpenFoup
                 btnOpenFoup.Enabled = True
-            Case 3024
+            Case wm_msg.WM_btnSlotMap
                 btnSlotMap.Enabled = True
-            Case 3025
+            Case wm_msg.WM_btnProcStart
                 btnProcStart.Enabled = True
-            Case 3026
+            Case wm_msg.WM_btnProcEnd
                 btnProcEnd.Enabled = True
-            Case 3027
+            Case wm_msg.WM_btnCloseFoup
                 btnCloseFoup.Enabled = True
-            Case 3028
+            Case wm_msg.WM_btnUnload
                 btnUnload.Enabled = True
 
-            Case 3029
+            Case wm_msg.WM_btnResetAll
                 ' Only the process-step buttons are disabled here. The control-mode and
                 ' access-mode buttons keep their state.
                 disable_all_btn()
-            Case 3030
+            Case wm_msg.WM_txtPt
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 ' LParam 1 writes to port 1, and any other value writes to port 2.
                 If CInt(m.LParam) = 1 Then
@@ -239,7 +239,7 @@ Public Class formMonitor
                 Else
                     txtPt2.Text = s
                 End If
-            Case 3031
+            Case wm_msg.WM_txtDock
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 ' LParam 1 writes to dock 1, and any other value writes to dock 2.
                 If CInt(m.LParam) = 1 Then
@@ -247,7 +247,7 @@ Public Class formMonitor
                 Else
                     txtDock2.Text = s
                 End If
-            Case 3032
+            Case wm_msg.WM_txtWork
                 s = Marshal.PtrToStringAnsi(m.WParam)
                 txtWork.Text = s
         End Select
@@ -342,7 +342,7 @@ Public Class formMonitor
 
         ' The display update is routed through message 3013, so button clicks and outside
         ' notifications share one path. SendMessage returns only after set_control_mode has run.
-        WinAPI.SendMessage(Me.Handle, 3013, mode, 0)
+        WinAPI.SendMessage(Me.Handle, wm_msg.WM_control, mode, 0)
     End Sub
     Private Sub btnOffline_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOffline.Click
         Dim mode As Integer
@@ -358,7 +358,7 @@ Public Class formMonitor
         End If
         sv1.Dispose()
 
-        WinAPI.SendMessage(Me.Handle, 3013, mode, 0)
+        WinAPI.SendMessage(Me.Handle, wm_msg.WM_control, mode, 0)
     End Sub
 
     '------------------------------------------------------------------
@@ -388,7 +388,7 @@ Public Class formMonitor
 
         ' As with the control mode, the display follows through message 3014 even if either SV
         ' update failed.
-        WinAPI.SendMessage(Me.Handle, 3014, mode, 0)
+        WinAPI.SendMessage(Me.Handle, wm_msg.WM_access, mode, 0)
     End Sub
     Private Sub btnManual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnManual.Click
         Dim mode As Integer
@@ -410,7 +410,7 @@ Public Class formMonitor
         End If
         sv1.Dispose()
 
-        WinAPI.SendMessage(Me.Handle, 3014, mode, 0)
+        WinAPI.SendMessage(Me.Handle, wm_msg.WM_access, mode, 0)
     End Sub
 
     Private Sub btnReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConfirm.Click

@@ -340,7 +340,7 @@ Public Class formSV
         Select Case m.Msg
             ' On message 3019 the grid window is treated as gone. The button is re-enabled and the
             ' reference is dropped, so a new grid can be opened.
-            Case 3019
+            Case wm_msg.WM_dgv_tab
                 btnShowDgv.Enabled = True
                 f_dgv = Nothing
 

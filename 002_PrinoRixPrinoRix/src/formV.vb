@@ -342,7 +342,7 @@ Public Class formV
         Select Case m.Msg
             ' Message 3019 clears the grid form reference and re-enables its button so another
             ' grid form can be opened.
-            Case 3019
+            Case wm_msg.WM_dgv_tab
                 btnShowDgv.Enabled = True
                 f_dgv = Nothing
         End Select

@@ -18,7 +18,7 @@ Friend Class s1f15_proc
 
     DshWpInfo.set_control_mode(ac)
     If Not (DshWpInfo.wp_monitor Is Nothing) Then
-      Call WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, 3013, ac, 0)
+      Call WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, wm_msg.WM_control, ac, 0)
     End If
 
     'reply

@@ -56,7 +56,7 @@ Friend Class s3f27_proc
         End If
 
         If Not (DshWpInfo.wp_monitor Is Nothing) Then
-          Call WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, 3014, access_mode, 0)
+          Call WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, wm_msg.WM_access, access_mode, 0)
         End If
 
       End If
