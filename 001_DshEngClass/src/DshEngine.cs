@@ -339,20 +339,20 @@ namespace DshEngClass
         {
             switch (fmt)
             {
-                case 0: return "L";
-                case 8: return "B";
-                case 9: return "BOOLEAN";
-                case 16: return "A";
-                case 24: return "I8";
-                case 25: return "I1";
-                case 26: return "I2";
-                case 28: return "I4";
-                case 32: return "F8";
-                case 36: return "F4";
-                case 40: return "U8";
-                case 41: return "U1";
-                case 42: return "U2";
-                case 44: return "U4";
+                case DshMsgConst.L: return "L";
+                case DshMsgConst.B: return "B";
+                case DshMsgConst.BOOLEAN: return "BOOLEAN";
+                case DshMsgConst.A: return "A";
+                case DshMsgConst.I8: return "I8";
+                case DshMsgConst.I1: return "I1";
+                case DshMsgConst.I2: return "I2";
+                case DshMsgConst.I4: return "I4";
+                case DshMsgConst.F8: return "F8";
+                case DshMsgConst.F4: return "F4";
+                case DshMsgConst.U8: return "U8";
+                case DshMsgConst.U1: return "U1";
+                case DshMsgConst.U2: return "U2";
+                case DshMsgConst.U4: return "U4";
             }
             return "??";
         }
@@ -362,10 +362,10 @@ namespace DshEngClass
         {
             switch (fmt)
             {
-                case 8: case 9: case 16: case 25: case 41: return 1;
-                case 26: case 42: return 2;
-                case 28: case 36: case 44: return 4;
-                case 24: case 32: case 40: return 8;
+                case DshMsgConst.B: case DshMsgConst.BOOLEAN: case DshMsgConst.A: case DshMsgConst.I1: case DshMsgConst.U1: return 1;
+                case DshMsgConst.I2: case DshMsgConst.U2: return 2;
+                case DshMsgConst.I4: case DshMsgConst.F4: case DshMsgConst.U4: return 4;
+                case DshMsgConst.I8: case DshMsgConst.F8: case DshMsgConst.U8: return 8;
             }
             return 0;
         }
@@ -385,7 +385,7 @@ namespace DshEngClass
         public static int D_PutItem(ref DSHMSG msg, int fmt, IntPtr value, int count)
         {
             if (count < 0) return ERR_PARAM;
-            if (fmt == 0) return put(ref msg, 0, null, count);
+            if (fmt == DshMsgConst.L) return put(ref msg, DshMsgConst.L, null, count);
             int n = item_size(fmt);
             if (n == 0) return ERR_PARAM;
             byte[] data = new byte[n * count];
@@ -408,7 +408,7 @@ namespace DshEngClass
         /// <summary>Text of at most count characters (A), or its bytes (B).</summary>
         public static int D_PutItem(ref DSHMSG msg, int fmt, string value, int count)
         {
-            if (fmt != 16 && fmt != 8) return ERR_FORMAT;
+            if (fmt != DshMsgConst.A && fmt != DshMsgConst.B) return ERR_FORMAT;
             byte[] t = System.Text.Encoding.Default.GetBytes(value ?? "");
             if (count < t.Length) Array.Resize(ref t, Math.Max(count, 0));
             return put(ref msg, fmt, t, t.Length);
@@ -416,7 +416,7 @@ namespace DshEngClass
 
         public static int D_PutItem(ref DSHMSG msg, int fmt, byte[] value, int count)
         {
-            if (fmt != 16 && fmt != 8 && fmt != 9 && fmt != 25 && fmt != 41) return ERR_FORMAT;
+            if (fmt != DshMsgConst.A && fmt != DshMsgConst.B && fmt != DshMsgConst.BOOLEAN && fmt != DshMsgConst.I1 && fmt != DshMsgConst.U1) return ERR_FORMAT;
             if (count < 0 || count > value.Length) return ERR_PARAM;
             byte[] t = new byte[count];
             Array.Copy(value, t, count);
@@ -426,12 +426,12 @@ namespace DshEngClass
         private static int put_number(ref DSHMSG msg, int fmt, long value, int count)
         {
             int n = item_size(fmt);
-            if (n == 0 || fmt == 16) return ERR_FORMAT;
+            if (n == 0 || fmt == DshMsgConst.A) return ERR_FORMAT;
             if (count != 1) return ERR_PARAM;
             byte[] data = new byte[n];
-            if (fmt == 36)
+            if (fmt == DshMsgConst.F4)
                 value = BitConverter.ToInt32(BitConverter.GetBytes((float)value), 0);
-            else if (fmt == 32)
+            else if (fmt == DshMsgConst.F8)
                 value = BitConverter.DoubleToInt64Bits(value);
             for (int i = 0; i < n; i++) data[i] = (byte)(value >> (8 * (n - 1 - i)));
             return put(ref msg, fmt, data, 1);
@@ -442,13 +442,13 @@ namespace DshEngClass
         {
             Cursor c = put_cur;
             if (c == null || c.buffer == IntPtr.Zero) return ERR_PARAM;
-            int len = fmt == 0 ? count : data.Length;
+            int len = fmt == DshMsgConst.L ? count : data.Length;
             int nlen = len > 0xFFFF ? 3 : len > 0xFF ? 2 : 1;
             if (len > 0xFFFFFF) return ERR_PARAM;
-            if (c.pos + 1 + nlen + (fmt == 0 ? 0 : len) > c.size) return ERR_OVERFLOW;
+            if (c.pos + 1 + nlen + (fmt == DshMsgConst.L ? 0 : len) > c.size) return ERR_OVERFLOW;
             Marshal.WriteByte(c.buffer, c.pos++, (byte)((fmt << 2) | nlen));
             for (int i = nlen - 1; i >= 0; i--) Marshal.WriteByte(c.buffer, c.pos++, (byte)(len >> (8 * i)));
-            if (fmt != 0 && len > 0)
+            if (fmt != DshMsgConst.L && len > 0)
             {
                 Marshal.Copy(data, 0, c.buffer + c.pos, len);
                 c.pos += len;
@@ -468,7 +468,7 @@ namespace DshEngClass
             if (nlen == 0 || c.pos + 1 + nlen > c.size) return ERR_NO_DATA;
             for (int i = 0; i < nlen; i++) len = (len << 8) | Marshal.ReadByte(c.buffer, c.pos + 1 + i);
             fmt = h >> 2;
-            if (fmt != 0 && c.pos + 1 + nlen + len > c.size) return ERR_NO_DATA;
+            if (fmt != DshMsgConst.L && c.pos + 1 + nlen + len > c.size) return ERR_NO_DATA;
             return 1 + nlen;
         }
 
@@ -513,7 +513,7 @@ namespace DshEngClass
         {
             value = 0;
             int n = item_size(fmt);
-            if (n == 0 || fmt == 16) return ERR_FORMAT;
+            if (n == 0 || fmt == DshMsgConst.A) return ERR_FORMAT;
             byte[] data;
             int ret = get(fmt, int.MaxValue, out data);
             if (ret < 0) return ret;
@@ -522,11 +522,11 @@ namespace DshEngClass
             for (int i = 0; i < n; i++) u = (u << 8) | data[i];
             switch (fmt)
             {
-                case 25: value = (sbyte)u; break;
-                case 26: value = (short)u; break;
-                case 28: value = (int)u; break;
-                case 36: value = (long)BitConverter.ToSingle(BitConverter.GetBytes((uint)u), 0); break;
-                case 32: value = (long)BitConverter.Int64BitsToDouble((long)u); break;
+                case DshMsgConst.I1: value = (sbyte)u; break;
+                case DshMsgConst.I2: value = (short)u; break;
+                case DshMsgConst.I4: value = (int)u; break;
+                case DshMsgConst.F4: value = (long)BitConverter.ToSingle(BitConverter.GetBytes((uint)u), 0); break;
+                case DshMsgConst.F8: value = (long)BitConverter.Int64BitsToDouble((long)u); break;
                 default: value = (long)u; break;
             }
             return data.Length / n;
@@ -540,7 +540,7 @@ namespace DshEngClass
             int h = header(c, out ifmt, out len);
             if (h < 0) return h;
             if (ifmt != fmt) return ERR_FORMAT;
-            if (fmt == 0)
+            if (fmt == DshMsgConst.L)
             {
                 c.pos += h;
                 if (debug_mode != 0) DshDebug.hsms_log("get L[" + len + "]");
