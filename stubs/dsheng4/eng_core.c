@@ -262,8 +262,8 @@ typedef struct { reply_fn done; void *ctx; int status, s, f; size_t len; uint8_t
 static void run_done(void *p)
 {
     done_t *d = p;
-    if (d->done && ev_may_call()) d->done(d->status, d->s, d->f, d->status == 0 ? d->body : NULL, d->len, d->ctx);
-    else if (d->done) d->done(DSH_ERR_CANCEL, d->s, d->f, NULL, 0, d->ctx == NULL ? NULL : d->ctx);
+    if (d->done && ev_may_call()) d->done(d->status, d->s, d->f, d->status == DSH_OK ? d->body : NULL, d->len, d->ctx);
+    else if (d->done) d->done(DSH_ERR_CANCEL, d->s, d->f, NULL, 0, d->ctx);
     free(d);
 }
 
@@ -406,7 +406,7 @@ static void enable_reply(int status, int s, int f, const uint8_t *body, size_t l
 {
     (void)s; (void)f; (void)ctx;
     int64_t commack = -1;
-    if (status == 0) {
+    if (status == DSH_OK) {
         sr_t r;
         sr_init(&r, body, len);
         if (sr_list(&r) == 2) sr_num(&r, &commack);
@@ -414,7 +414,7 @@ static void enable_reply(int status, int s, int f, const uint8_t *body, size_t l
     ENG_LOCK();
     enable_busy = 0;
     ENG_UNLOCK();
-    if (status == 0 && commack == 0) communication_established();
+    if (status == DSH_OK && commack == 0) communication_established();
     else ev_post(enable_step, NULL, comm.comm_delay * 1000);
 }
 
@@ -838,8 +838,8 @@ typedef struct { cb_primary_t cb; uint32_t upara; } prim_t;
 static void primary_done(int status, int s, int f, const uint8_t *body, size_t len, void *ctx)
 {
     prim_t *p = ctx;
-    DSHMSG r = { s, f, 0, status == 0 ? (int)len : 0, NULL };
-    if (status == 0 && len) { r.buffer = malloc(len); memcpy(r.buffer, body, len); }
+    DSHMSG r = { s, f, 0, status == DSH_OK ? (int)len : 0, NULL };
+    if (status == DSH_OK && len) { r.buffer = malloc(len); memcpy(r.buffer, body, len); }
     if (p->cb && ev_may_call()) p->cb(status, &r, p->upara);
     free(r.buffer);
     free(p);

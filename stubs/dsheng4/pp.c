@@ -785,8 +785,8 @@ static void send_done(int status, int s, int f, const uint8_t *body, size_t len,
     sr_t r;
     memset(&u, 0, sizeof u);
     sr_init(&r, body, len);
-    if (status == 0 && (s != q->s || f != q->f + 1)) status = DSH_ERR_REJECT;
-    if (status == 0) {
+    if (status == DSH_OK && (s != q->s || f != q->f + 1)) status = DSH_ERR_REJECT;
+    if (status == DSH_OK) {
         int ok = -1;
         switch (q->s * 100 + q->f) {
         case 701: case 703: case 723: case 729:          /* <B PPGNT> / <B ACKC7> */
@@ -821,8 +821,8 @@ static void send_done(int status, int s, int f, const uint8_t *body, size_t len,
         if (ok < 0) status = DSH_ERR_PARAM;
         else if (q->s * 100 + q->f != 727) info = &u;
     }
-    if (status != 0) eng_log("S%dF%d: reply status %d", q->s, q->f, status);
-    if (q->cb && ev_may_call()) q->cb(status, status == 0 ? info : NULL, q->upara);
+    if (status != DSH_OK) eng_log("S%dF%d: reply status %d", q->s, q->f, status);
+    if (q->cb && ev_may_call()) q->cb(status, status == DSH_OK ? info : NULL, q->upara);
     if (info) {
         switch (q->s * 100 + q->f) {
         case 705: DshFreeTPP_INFO(&u.pp); break;

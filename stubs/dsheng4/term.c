@@ -65,14 +65,14 @@ static void s10f1_done(int status, int s, int f, const uint8_t *body, size_t len
     (void)s; (void)f;
     s10f1_t *c = ctx;
     int ack = 0;
-    if (status == 0) {
+    if (status == DSH_OK) {
         sr_t r;
         int64_t v;
         sr_init(&r, body, len);
         if (sr_num(&r, &v) < 0) status = DSH_ERR_PARAM;
         else ack = (int)v;
     }
-    if (c->cb && ev_may_call()) c->cb(status, status == 0 ? &ack : NULL, c->upara);
+    if (c->cb && ev_may_call()) c->cb(status, status == DSH_OK ? &ack : NULL, c->upara);
     free(c);
 }
 
