@@ -922,7 +922,7 @@ namespace DshEngClass
         }
     }
 
-    // ---- structs (C mirrors in notes/car-exports.md; lists are a count and a native array of
+    // ---- structs (lists are a count and a native array of
     // pointers to the elements, texts are char*) ----
 
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]

@@ -19,7 +19,7 @@ namespace DshEngClass
         public IntPtr attr_list;    // TOBJ_ATTR_INFO[attr_count]
     }
 
-    /// <summary>One attribute; attrdata by attr_index (see DshCj.copy_attr).</summary>
+    /// <summary>One attribute; attrdata by attr_index (see the DshCjAttr constructor).</summary>
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
     public struct TOBJ_ATTR_INFO
     {
@@ -872,8 +872,7 @@ namespace DshEngClass
         public int set()
         {
             TPRJ_INFO t = new TPRJ_INFO();
-            int m_count = cars.Count + mids.Count;
-            eng_lib.DshInitPrjInfo(ref t, DshLib.ansi(m_prjid), m_mf, 0, m_count,
+            eng_lib.DshInitPrjInfo(ref t, DshLib.ansi(m_prjid), m_mf, 0, cars.Count + mids.Count,
                 m_prrecipemethod, m_prprocessstart, ceids.Count);
             TRCP_INFO r = new TRCP_INFO();
             eng_lib.DshInitRcpInfo(ref r, DshLib.ansi(m_rcpid), DshLib.ansi(""), 0);

@@ -7,7 +7,7 @@ namespace DshEngClass
 
     // Process programs, formatted process programs and recipes (S7, S15)
 
-    // ----- structs the engine fills or reads (C mirrors in notes/pp-exports.md) -----
+    // ----- structs the engine fills or reads -----
 
     /// <summary>A process program: PPID and PPBODY as ANSI texts.</summary>
     [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Ansi)]
@@ -919,8 +919,7 @@ namespace DshEngClass
                     return 0;
                 });
                 TFPP_INFO dummy = new TFPP_INFO();
-                int ret = eng_api.EngSendS7F25(DshLib.ansi(ppid), ref dummy, DshPpRequest.s7f25, no);
-                return DshPpRequest.wait(no, ret, ev, ref end_status);
+                return DshPpRequest.wait(no, eng_api.EngSendS7F25(DshLib.ansi(ppid), ref dummy, DshPpRequest.s7f25, no), ev, ref end_status);
             }
         }
 

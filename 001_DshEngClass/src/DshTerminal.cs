@@ -7,7 +7,7 @@ namespace DshEngClass
     // Terminal messages, remote commands and spooling (S10, S2F41, S2F49, S2F43)
 
     //---------------------------------------------------------------------------------------------
-    // Structs the engine fills or builds (C mirrors in notes/term-exports.md)
+    // Structs the engine fills or builds
     //---------------------------------------------------------------------------------------------
 
     /// <summary>S10F5: tid and count lines (list = char*[count]).</summary>
