@@ -22,9 +22,9 @@ Friend Class disp_trace_info
             For i As Integer = 0 To info.svid_count - 1
                 ' Each DshSV wraps one svid_list entry and is disposed as soon as its line is
                 ' written.
-                Dim svid As New DshEngClass.DshSV(info.svid_list(i))
-                OutLog("      " + i.ToString + ". " + DshEngClass.DshLib.LeftPad(svid.id.ToString, 5) + "  " + svid.name)
-                svid.Dispose()
+                Dim sv As New DshEngClass.DshSV(info.svid_list(i))
+                OutLog("      " + i.ToString + ". " + DshEngClass.DshLib.LeftPad(sv.id.ToString, 5) + "  " + sv.name)
+                sv.Dispose()
             Next
         End If
     End Sub

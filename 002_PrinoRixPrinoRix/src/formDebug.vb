@@ -26,7 +26,7 @@ Public Class formDebug
     Private Const log_file As String = "debug.log"
     Private Const opt_file As String = "opt.txt"
 
-    Private tagx As Integer = 0
+    Private resize_ready As Integer = 0
     Private d_mh As Integer
     Private d_mw As Integer
     Private Const MAX_LOG_LINE As Integer = 3000
@@ -86,7 +86,7 @@ Public Class formDebug
         d_mh = Me.Height - txtLog.Height
         d_mw = Me.Width - txtLog.Width
         ' Set last so that Resize does nothing until d_mh and d_mw have been measured.
-        tagx = 1
+        resize_ready = 1
     End Sub
     ''' <summary>
     ''' The close is cancelled unless close_enable is True, so the form is only hidden and strm
@@ -714,7 +714,7 @@ Public Class formDebug
     End Sub
 
     Private Sub formDebug_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        If tagx = 0 Then Exit Sub
+        If resize_ready = 0 Then Exit Sub
         txtLog.Height = Me.Height - d_mh
         txtLog.Width = Me.Width - d_mw
     End Sub

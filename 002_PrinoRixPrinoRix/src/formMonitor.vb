@@ -10,7 +10,7 @@ Public Class formMonitor
     ''' This runs on form load. It positions the window, registers it, sets the monitor state to 0,
     ''' disables the control buttons and clears the alarm and terminal message.
     ''' </summary>
-    Private Sub formEqSim_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub formMonitor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Top = 0                          ' Top
         fm = formMain.fm                    ' Mainform
         ' This places the window at the top of the screen, directly to the right of the main form.
@@ -41,9 +41,9 @@ Public Class formMonitor
     End Sub
 
     '------------------------------------------------------------------
-    '   formEqSim_FormClosing
+    '   formMonitor_FormClosing
     '------------------------------------------------------------------
-    Private Sub formEqSim_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub formMonitor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Closing reverses the load steps. It sets the state to -1, drops formMain's reference,
         ' re-enables its monitor button, then unregisters the form.
         DshWpInfo.set_monitor_state(-1)     ' Monitor state
@@ -413,7 +413,7 @@ Public Class formMonitor
         WinAPI.SendMessage(Me.Handle, wm_msg.WM_access, mode, 0)
     End Sub
 
-    Private Sub btnReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConfirm.Click
+    Private Sub btnConfirm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConfirm.Click
         txtAlarm.Text = ""                      ' Alarm state
         txtTMsg.Text = ""                       ' Terminal Message
     End Sub

@@ -111,15 +111,15 @@ Public Class formRP
                                  ByVal e As System.EventArgs) Handles btnGetContent.Click
         Dim rpid As UInt32 = get_id()
 
-        Dim ce_info As New DshRpContent(rpid)
-        Dim ei As Integer = obj_info.get_content(ce_info)
+        Dim rp_content As New DshRpContent(rpid)
+        Dim ei As Integer = obj_info.get_content(rp_content)
         If ei >= 0 Then
-            Call disp_ce_info.disp_DshRpContent(ce_info)
+            Call disp_ce_info.disp_DshRpContent(rp_content)
         Else
             Call OutLog(" !! get_content error")
         End If
 
-        ce_info.Dispose()
+        rp_content.Dispose()
     End Sub
 
     Private Sub btnName_Click(ByVal sender As System.Object, _

@@ -10,7 +10,7 @@ Friend Class s2f43_proc
     OutLog(" S2F43 Reset Stream and Function(Spooling)")
 
     Dim err_code, ret As Integer
-    Dim subst As New DshEngClass.DshSpool
+    Dim spool As New DshEngClass.DshSpool
     Dim rsp As DshEngClass.DshSpoolRsp
     Dim rsp2 As DshEngClass.DshS2F44Response
     Dim ss As New DshEngClass.DshSpoolList
@@ -27,14 +27,14 @@ Friend Class s2f43_proc
       For i_list = 0 To ss.count - 1
         stream = ss.list(i_list).stream
         OutLog(" s2f43() s=" + stream.ToString)
-        subst.clear_stream(stream)
+        spool.clear_stream(stream)
         For i_func = 0 To ss.list(i_list).count - 1
-          subst.add_func(stream, ss.list(i_list).func_list(i_func))
+          spool.add_func(stream, ss.list(i_list).func_list(i_func))
         Next
-        subst.set(stream)
+        spool.set(stream)
       Next
 
-      disp_spool.disp_DshSpool(subst)
+      disp_spool.disp_DshSpool(spool)
 
       err_code = formAckSet.get_ack_data(4)
 
@@ -65,7 +65,7 @@ Friend Class s2f43_proc
     rsp2 = New DshEngClass.DshS2F44Response
     rsp2.response(trid, rsp)
 
-    subst.Dispose()
+    spool.Dispose()
     ss.Dispose()
     rsp.Dispose()
     rsp2.Dispose()

@@ -121,22 +121,22 @@ Friend Class s3f17_proc
     OutLog("  info.get_attr_pos(dsh_const.CA_ContentMap)=" + poscon.ToString)
     If poscon >= 0 Then
       Dim i As Integer
-      Dim lot_id As String
+      Dim subst_id As String
       loop_count = Math.Min(loop_count, _
                             Math.Min(ItemCount(info.list(poscon).content_map.subst_list), _
                                      ItemCount(info.list(poscon).content_map.lotid_list)))
       For i = 0 To (loop_count - 1)
-        lot_id = info.list(poscon).content_map.subst_list(i)
-        subst = New DshEngClass.DshSubst(lot_id)
-        err_code = subst.get(lot_id)
+        subst_id = info.list(poscon).content_map.subst_list(i)
+        subst = New DshEngClass.DshSubst(subst_id)
+        err_code = subst.get(subst_id)
         If err_code <> 0 Then
           'create
-          subst.alloc_id(lot_id)
+          subst.alloc_id(subst_id)
         End If
         subst.lot_id = info.list(poscon).content_map.lotid_list(i)
         subst.set()
 
-        car_class.slot_list(i).mid = lot_id
+        car_class.slot_list(i).mid = subst_id
       Next
 
       Dim svv As DshEngClass.DshSV
