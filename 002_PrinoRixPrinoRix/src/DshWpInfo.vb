@@ -82,7 +82,7 @@ Public Class DshWpInfo
 
     Public Const REQ_MSG_S3F23 = 791
     '
-    Public Const RSP_MSG_S6F12 = 1547
+    Public Const RSP_MSG_S6F12 = 1548
 
     ''' <summary>
     ''' Task requests start at 32768, above every stream and function code, since a SECS stream
