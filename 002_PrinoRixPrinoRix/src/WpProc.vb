@@ -297,6 +297,7 @@ Public Class WpProc
                     cj1_class.id = cjid
                     cj1_class.state = cj_state
                     cj1_class.set()
+                    cj1_class.Dispose()
                     ei = send_s6f11_wait(15826) ' CE送信
                     If ei <> 0 Then
                         error_abort("S6F11 send error CEID = CE_CJobComplete")
@@ -309,6 +310,7 @@ Public Class WpProc
                     If qmsg.code = 3595 Then
                         cj2_class = New DshCj
                         cj2_class.delete(cjid)
+                        cj2_class.Dispose()
                         cj_state = 0
                         sv_class.set_id(8230)
                         sv_class.set_value(cj_state)
