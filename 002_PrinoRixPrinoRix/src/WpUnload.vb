@@ -139,13 +139,13 @@ Public Class WpUnload
                         If ei <> 0 Then
                             error_abort("S6F11 send error CEID = CE_CarComplete")
                         Else
+                            transfer_status = 3
+                            sv_class.set_id(8206)
+                            sv_class.set_value(transfer_status)
                             ei = send_s6f11_wait(15856) ' CE送信
                             If ei <> 0 Then
                                 error_abort("S6F11 send error CEID = CE_ReadyToUnload")
                             Else
-                                transfer_status = 3
-                                sv_class.set_id(8206)
-                                sv_class.set_value(transfer_status)
                                 set_state(18)
                                 disp_state(" 搬出開始")
                                 loop_flag = 1
