@@ -55,6 +55,7 @@ Friend Class class_dgv_CE
             rcount = 1
         Else
             'CEの数にリンクレポートの数を加算する
+            ce_class.Dispose()
             For i As Integer = 0 To id_count - 1
                 ce_class = New DshEngClass.DshCE(id_list(i))
                 If (ce_class.rp_count > 1) Then
