@@ -56,6 +56,7 @@ Friend Class class_dgv_Report
             rcount = 1
         Else
             'レポートの数に変数の数を加算する
+            rp_class.Dispose()
             For i As Integer = 0 To id_count - 1
                 rp_class = New DshEngClass.DshReport(id_list(i))
                 If (rp_class.v_count > 1) Then
