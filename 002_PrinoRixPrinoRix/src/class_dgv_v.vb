@@ -140,6 +140,7 @@ Friend Class class_dgv_v
                     ReDim name_list(v_count - 1)
                     v_class.get_id_list(id_list, name_list, v_count)
                 End If
+                v_class.Dispose()
         End Select
 
         Return v_count
