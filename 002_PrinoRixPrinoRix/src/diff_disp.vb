@@ -152,7 +152,10 @@ Friend Class disp_ce_info
         OutLog("  ceid      = " + info.ceid.ToString + "  " + c.name)
 
         ' In mode 0 only the header and the ceid line are printed, not the reports.
-        If formid.fm.get_s6f11_disp_mode = 0 Then Exit Sub
+        If formid.fm.get_s6f11_disp_mode = 0 Then
+            c.Dispose()
+            Exit Sub
+        End If
 
         Dim vc As Integer
         rp_count = info.count
