@@ -38,7 +38,7 @@ Public Class dsh_class_timer
         Dim i As Integer = 0
         For i = 0 To MAX_TIMER - 1
             ctb(i).id = i
-            If (i < (MAX_TIMER - 2)) Then
+            If (i < (MAX_TIMER - 1)) Then
                 ctb(i).[next] = i + 1
             Else
                 ctb(i).[next] = nil
@@ -117,7 +117,7 @@ Public Class dsh_class_timer
             'off the top block
             top_ptr = ctb(x).[next]
             ret = x
-        Else
+        ElseIf (top_ptr <> nil) Then
             'find the matched block
             p = top_ptr : ret = ctb(q).[next]
             Do Until (ret = nil) OrElse (ret = x)
@@ -151,8 +151,17 @@ Public Class dsh_class_timer
     End Function
 
     Public Sub wait_event(ByVal tn As Integer)
+        Dim ev As Threading.AutoResetEvent
+        System.Threading.Monitor.Enter(syncObject)
+        ev = ctb(tn).evid
+        System.Threading.Monitor.Exit(syncObject)
+        ' Nothing or a closed event means the timer has already expired or been stopped.
+        If ev Is Nothing Then Return
         ' Waits with no timeout.
-        ctb(tn).evid.WaitOne()
+        Try
+            ev.WaitOne()
+        Catch ex As ObjectDisposedException
+        End Try
     End Sub
 
     Public Sub set_event(ByVal tn As Integer)
@@ -171,7 +180,7 @@ Public Class dsh_class_timer
             ' next is read first because do_stop_timer relinks q into the free list.
             Dim nxt As Integer = ctb(q).[next]
             ctb(q).t_count -= 1
-            If (ctb(q).t_count = 0) Then
+            If (ctb(q).t_count <= 0) Then
                 ' The waiter is signaled before the slot is released and its event is closed.
                 ctb(q).evid.Set()
                 do_stop_timer(q)
