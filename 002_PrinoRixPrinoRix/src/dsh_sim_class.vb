@@ -297,7 +297,7 @@ Class sim_const
         ElseIf (st = SOPE_PORT_ASSOCIATED) Then
             Return "SOPE_PORT_ASSOCIATED"
         ElseIf (st = SOPE_ID_VERIFY_END) Then
-            Return "SOPE_SOPE_ID_VERIFY_END"
+            Return "SOPE_ID_VERIFY_END"
         ElseIf (st = SOPE_OPEN_FOUP) Then
             Return "SOPE_OPEN_FOUP"
         ElseIf (st = SOPE_READ_SLOTMAP) Then
