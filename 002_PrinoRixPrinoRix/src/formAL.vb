@@ -176,10 +176,10 @@ Public Class formAL
 		' Index 1 runs send_wait on a worker thread; otherwise send returns at once and completion
 		' arrives in callback_NotifyAlarm.
 		If cbBlock.SelectedIndex = 1 Then	' ブロック
-			' The worker reads the shared alid field, not a copy, so the field must be set before
-			' Start.
+			' The worker gets its own copy of alid, so a later click cannot change the alarm it
+			' sends.
 			t = New Thread(AddressOf s5f1_thread)
-			t.Start()
+			t.Start(alid)
 		Else	' 非ブロック
 			Dim obj_s5f1 As New DshS5F1Send(alid)
 			ei = obj_s5f1.send(al_flag, cback_s5f1, 501)
@@ -192,13 +192,15 @@ Public Class formAL
 				Dim wp_altx As IntPtr = Marshal.StringToCoTaskMemAnsi(obj_info.altx)
 				WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, wm_msg.WM_alarm, wp_altx, 0)
 				Marshal.FreeCoTaskMem(wp_altx)
+				obj_info.Dispose()
 			End If
 			obj_s5f1.Dispose()
 		End If
 	End Sub
 
 	Private Shared alid As UInteger
-	Private Sub s5f1_thread()
+	Private Sub s5f1_thread(ByVal id As Object)
+		Dim alid As UInteger = CUInt(id)
 		Dim ei As Integer
 		Dim obj_info As New DshAlarm(alid)
 		Dim obj_s5f1 As New DshS5F1Send()
