@@ -31,9 +31,8 @@ Public Class formEC
             ' Setting SelectedIndex raises SelectedIndexChanged, which calls refresh_val and
             ' get_id, so ec_class and id_list must already be filled at this point.
             cbId.SelectedIndex = 0
+            refresh_val()
         End If
-
-        refresh_val()
     End Sub
 
     Private Sub formEC_FormClosing(ByVal sender As Object, _
