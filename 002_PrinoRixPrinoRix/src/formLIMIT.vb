@@ -91,8 +91,11 @@ Partial Public Class formLIMIT
     ''' </summary>
     Private Function get_id() As UInt32
 
-        ' Needs an item selected in cbId; with SelectedIndex at -1 the array access throws. Also
+        ' Needs an item selected in cbId; with SelectedIndex at -1 it returns UInt32.MaxValue. Also
         ' stores the id in obj_info.
+        If cbId.SelectedIndex < 0 Then
+            Return UInt32.MaxValue
+        End If
         id = id_list(cbId.SelectedIndex)
         obj_info.set_id(id)
         OutLog("** vid = " & id.ToString & " " & _
@@ -108,17 +111,20 @@ Partial Public Class formLIMIT
     Private Function set_limit_info() As Int32
         Dim ret As Int32 = 0
 
-        ' Throws FormatException on empty or non-numeric text. The same applies to each LimitID
+        ' Empty or non-numeric text is reported as an error. The same applies to each LimitID
         ' box below.
-        Dim limit_count As Integer = Convert.ToInt32(cbCount.Text, 10)
-        If limit_count <= 0 OrElse limit_count > MAX_LMTID Then
+        Dim limit_count As Integer
+        If Not Integer.TryParse(cbCount.Text, limit_count) OrElse limit_count <= 0 OrElse limit_count > MAX_LMTID Then
             Return -1
         End If
         ' Clears the earlier entries so they don't build up across repeated sets.
         obj_info.clear()
         Dim fmt As Int32 = obj_info.format
         For i As Integer = 0 To limit_count - 1
-            Dim lmt_id As Int32 = Convert.ToInt32(txtIdList(i).Text, 10)
+            Dim lmt_id As Int32
+            If Not Int32.TryParse(txtIdList(i).Text, lmt_id) Then
+                Return -1
+            End If
             Dim upper_data As IntPtr = DshLib.StringToFormatData(txtUppList(i).Text, fmt)
             Dim lower_data As IntPtr = DshLib.StringToFormatData(txtLowList(i).Text, fmt)
             obj_info.add_limitid(lmt_id, upper_data, lower_data)
@@ -131,7 +137,9 @@ Partial Public Class formLIMIT
 
     Private Sub btnSetVLimit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetVLimit.Click
         ' Must come first so obj_info holds the chosen VID before set() runs.
-        get_id()
+        If (get_id() = UInt32.MaxValue) Then
+            Return
+        End If
         If set_limit_info() < 0 Then
             OutLog(" !! set error")
             Return
@@ -142,7 +150,7 @@ Partial Public Class formLIMIT
     End Sub
 
     Private Sub btnGetVLimt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetVLimt.Click
-        If (get_id() = UInt64.MaxValue) Then
+        If (get_id() = UInt32.MaxValue) Then
             Return
         End If
         Dim ei As Int32 = obj_info.get(id)
@@ -153,7 +161,7 @@ Partial Public Class formLIMIT
     End Sub
 
     Private Sub btnDeVLimit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeVLimit.Click
-        If (get_id() = UInt64.MaxValue) Then
+        If (get_id() = UInt32.MaxValue) Then
             Return
         End If
 
@@ -211,12 +219,12 @@ Partial Public Class formLIMIT
         Me.cbCount.SelectedIndex = 0
         Dim fmt As Int32
         Dim id As UInt32 = get_id()
-        If (id = UInt64.MaxValue) Then
+        If (id = UInt32.MaxValue) Then
             Return
         End If
 
         Dim ei As Int32 = obj_info.get(id)
-        Dim lmt_cnt As Integer = obj_info.count
+        Dim lmt_cnt As Integer = Math.Min(obj_info.count, MAX_LMTID)
         ' The items run "0","1",… in order, so the index equals the count. For example, 2 entries
         ' select item "2".
         Me.cbCount.SelectedIndex = lmt_cnt

@@ -306,6 +306,11 @@ Public Class VariableTests
             Choose(f, "cbId", "Pressure")
             Choose(f, "cbId", "WaferCount")
             Assert.Equal("  ;  ;  ", Rows(f))
+            Prog.Host(0.5, "S2F45 W <L <U4 4> <L <L <U4 0x2031> <L <L <B 1> <U4 20> <U4 5>> <L <B 2> <U4 25> <U4 21>> " &
+                           "<L <B 3> <U4 30> <U4 26>> <L <B 4> <U4 35> <U4 31>>>>>>")
+            Choose(f, "cbId", "Pressure")
+            Choose(f, "cbId", "WaferCount")            ' four limits: the window shows its three rows
+            Assert.Equal("1 5 20;2 21 25;3 26 30", Rows(f))
         Finally
             Prog.Click(f, "btnQuit")
         End Try
