@@ -271,6 +271,8 @@ Public Class formMain
         ' setting reserved value (Such as File Name)
         ret_val = class_SetRsvdVar.set_reserved_variable(Me, eng_class)
         If ret_val <> 0 Then
+            eng_class.stop()
+            eng_class.Dispose()
             Return ret_val
         End If
 
