@@ -157,6 +157,9 @@ Public Class formRCP
         Dim ei As Integer
 
         ' RCP設定
+        If cbId.SelectedIndex < 0 Then
+            Return
+        End If
         rcp_class.id = id_list(cbId.SelectedIndex)
 
         ei = set_rcpinfo()
@@ -181,6 +184,9 @@ Public Class formRCP
         Dim ei As Integer
 
         ' RCP設定
+        If cbId.SelectedIndex < 0 Then
+            Return
+        End If
         ei = rcp_class.get(id_list(cbId.SelectedIndex))
 
         OutLog(" rcp_class.get() ei=" + ei.ToString())
@@ -196,6 +202,9 @@ Public Class formRCP
     Private Sub btnDelIno_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelIno.Click
         Dim ei As Integer
 
+        If cbId.SelectedIndex < 0 Then
+            Return
+        End If
         ei = rcp_class.delete(id_list(cbId.SelectedIndex))
 
         OutLog(" rcp_class.delete() ei=" + ei.ToString())
@@ -377,9 +386,9 @@ Public Class formRCP
 
             DshLog.log(" rmspace = " + errinfo.rmspace.ToString())
 
-            errinfo.Dispose()
-
         End If
+
+        errinfo.Dispose()
 
         Return 0
     End Function
@@ -402,6 +411,7 @@ Public Class formRCP
         ' A negative result stops here, before any message is built.
         If ei < 0 Then
             OutLog(" !! rcp " + cbId.Text + " information not got")
+            rcp_class.Dispose()
             Return
         End If
 
@@ -439,13 +449,20 @@ Public Class formRCP
 
         End If
 
-        ' FormClosing sets formid.fRCP to Nothing, so this line needs the form to still be open
-        ' when the reply arrives.
-        formid.fRCP.btnS15F13.Enabled = True
+        ' FormClosing sets formid.fRCP to Nothing, so the button is enabled only while the form
+        ' is still open, on the form's own thread.
+        Dim f As formRCP = formid.fRCP
+        If f IsNot Nothing AndAlso Not f.IsDisposed AndAlso f.IsHandleCreated Then
+            f.BeginInvoke(New System.Windows.Forms.MethodInvoker(AddressOf f.enable_s15f13))
+        End If
         errinfo.Dispose()
 
         Return 0
     End Function
+
+    Private Sub enable_s15f13()
+        btnS15F13.Enabled = True
+    End Sub
 
 
     'rcp s15f17をする
@@ -459,8 +476,13 @@ Public Class formRCP
         errinfo17 = New DshRcpS15F18Rsp()
 
         rcpid = cbId.Text
-        ' Convert.ToInt32 throws on empty or non-decimal text.
-        seccode = Convert.ToInt32(txtSecCode.Text, 10)
+        ' Empty or non-decimal text stops here, before any message is sent.
+        If Not Integer.TryParse(txtSecCode.Text, seccode) Then
+            OutLog(" !! seccode " + txtSecCode.Text + " is not a number")
+            errinfo17.Dispose()
+            send_info.Dispose()
+            Return
+        End If
         ei = send_info.send_S15F17(rcpid, seccode, errinfo17, cback_s15f17, 1517)
         OutLog(" send_info.send_s15f17() ei = " + ei.ToString())
         OutLog(" rcpid = " + rcpid)

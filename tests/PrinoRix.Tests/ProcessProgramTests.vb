@@ -180,7 +180,13 @@ Public Class ProcessProgramTests
             "        attr count = 2", "          0. attr name  = para1", "             attr value = value1",
             "          1. attr name  = para2", "             attr value = value2",
             "    rcpbody    = rcp_body", "    secnm count= 0", "    rmack     = 0", "    err_count = 0"}), skip))
-        Prog.UI(Sub() w.Close())
+        skip = Prog.Log().Length
+        Prog.UI(Sub()                               ' the window is closed before the reply comes
+                    btn.PerformClick()
+                    w.Close()
+                End Sub)
+        Assert.True(Logged("----- Class DshS15Rsp - S15F14 -----" & vbLf & "    rmack     = 0", skip))
+        Assert.True(Prog.Enabled(p.fm, "btnRcp"))
         Dim out As String = Prog.HostOut(host)
         Assert.Contains("recv S15F3 W <L <A ""RCP100""> <U1 0>>", out)
         Assert.Contains("recv S15F3 W <L <A ""RCP100""> <U1 1>>", out)
