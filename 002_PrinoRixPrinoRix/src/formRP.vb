@@ -94,8 +94,12 @@ Public Class formRP
         ' get_id runs here for its set_rpid call and log line; the returned id is not read.
         Dim rpid As UInt32 = get_id()
 
-        ' This refills id_list and name_list but not cbId; only setup_list rebuilds both.
-        Dim cnt As Integer = obj_info.get_id_list(id_list, name_list, MAX_ID)
+        ' setup_list refills id_list and name_list and rebuilds cbId with them. The report selected
+        ' before stays selected while it is still listed.
+        Dim sel As String = cbId.Text
+        Call setup_list()
+        If cbId.Items.Contains(sel) Then cbId.SelectedIndex = cbId.Items.IndexOf(sel)
+        Dim cnt As Integer = id_count
         For i As Integer = 0 To cnt - 1
             Call OutLog(" " & DshLib.LeftPad(i.ToString, 3) _
                 & ". = " & DshLib.LeftPad(id_list(i).ToString, 5) _
