@@ -42,7 +42,9 @@ Public Class formS10F1
     Private Sub btnSend_Click(ByVal sender As System.Object, _
                               ByVal e As System.EventArgs) Handles btnSendS10F1.Click
         ' Terminal ids are 1-based: the first item, "1", is index 0, so 0 + 1 = 1.
-        Call t_info.set_info(cbTid.SelectedIndex + 1, txtMsg.Text)
+        Dim tid As Integer = cbTid.SelectedIndex + 1
+        If cbTid.SelectedIndex < 0 Then Integer.TryParse(cbTid.Text, tid)
+        Call t_info.set_info(tid, txtMsg.Text)
 
         Dim s10f1 As New DshS10F1Send(t_info)
         Dim ei As Integer = s10f1.send_s10f1(ackc10, cback_s10f1, 1001)
