@@ -70,6 +70,9 @@ Public Class formSV
 
         ' The combo index is used directly as the index into id_list, which relies on the parallel
         ' order set at load.
+        If cbId.SelectedIndex < 0 Then
+            Return UNDEFID
+        End If
         Dim id As UInteger = id_list(cbId.SelectedIndex)
         ' set_id selects which variable every later sv_class property reads, so each handler calls
         ' get_id first.
