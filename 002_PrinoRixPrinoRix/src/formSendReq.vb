@@ -130,6 +130,7 @@ Public Class formSendReq
         End If
         If (n < 0) Then
             DshLog.log(" !! Message setup error" & vbCrLf)
+            System.Runtime.InteropServices.Marshal.FreeCoTaskMem(hptr)
             Exit Sub
         End If
 
@@ -195,6 +196,7 @@ Public Class formSendReq
         End If
         If (n < 0) Then
             DshLog.log(" !! Message setup error" & vbCrLf)
+            System.Runtime.InteropServices.Marshal.FreeCoTaskMem(hptr)
             Exit Sub
         End If
 
