@@ -82,8 +82,10 @@ Public Class formTRACE
         Dim ac As Integer
 
         ac = cbSvId.SelectedIndex
-        ' The same SVID can be added twice. With no SVs, SelectedIndex is -1 and the array read
-        ' throws.
+        ' The same SVID can be added twice. With no SVs, SelectedIndex is -1 and nothing is added.
+        If ac < 0 Then
+            Exit Sub
+        End If
         lstSvId.Items.Add(svid_list(ac).ToString)
         lstSvIdName.Items.Add(svname_list(ac))
     End Sub
@@ -119,8 +121,11 @@ Public Class formTRACE
     Private Sub btnSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSet.Click
         Dim ei As Integer
 
-        ' With no trace IDs, SelectedIndex is -1 and the array read throws. The same holds for Get
+        ' With no trace IDs, SelectedIndex is -1 and nothing is done. The same holds for Get
         ' and Delete.
+        If cbId.SelectedIndex < 0 Then
+            Exit Sub
+        End If
         trace_class.id = id_list(cbId.SelectedIndex)
         ei = set_trinfo()
         If ei <> 0 Then
@@ -134,6 +139,9 @@ Public Class formTRACE
     Private Sub btnGet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGet.Click
         Dim ei As Integer
 
+        If cbId.SelectedIndex < 0 Then
+            Exit Sub
+        End If
         ei = trace_class.[Get](id_list(cbId.SelectedIndex))
         OutLog(" trace_class.get() ei = " & ei.ToString)
         ' Only a negative result is treated as failure.
@@ -146,6 +154,9 @@ Public Class formTRACE
     Private Sub btnDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDel.Click
         Dim ei As Integer
 
+        If cbId.SelectedIndex < 0 Then
+            Exit Sub
+        End If
         ei = trace_class.delete(id_list(cbId.SelectedIndex))
         OutLog(" trace_class.delete() ei = " & ei.ToString)
         setup_list()
@@ -191,6 +202,9 @@ Public Class formTRACE
         If txtDsper_time.Text.Trim = "" Then
             bempty = True
         End If
+        If txtDsper.Text.Trim = "" Then
+            bempty = True
+        End If
         If txtTotSmp.Text.Trim = "" Then
             bempty = True
         End If
@@ -211,11 +225,11 @@ Public Class formTRACE
         Do While dsper.Length < 8
             dsper = "0" & dsper
         Loop
-        ' Non-numeric text makes Convert.ToInt32 throw a FormatException. Nothing in this method
-        ' catches it.
-        total_sample = Convert.ToInt32(txtTotSmp.Text)
-        repgsz = Convert.ToInt32(txtRepgsz.Text)
-        sv_count = Convert.ToInt32(txtSvCount.Text)
+        ' Non-numeric text is reported and the method returns -1.
+        If Not Integer.TryParse(txtTotSmp.Text, total_sample) OrElse Not Integer.TryParse(txtRepgsz.Text, repgsz) OrElse Not Integer.TryParse(txtSvCount.Text, sv_count) Then
+            OutLog(" !!-1 設定した情報を確認してください。")
+            Return -1
+        End If
         bempty = False
         ' x keeps only the last failed check. With total_sample and sv_count both 0, x is 4; a
         ' too-large sv_count reports 5.
