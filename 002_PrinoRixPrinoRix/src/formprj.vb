@@ -141,6 +141,11 @@ Public Class formPRJ
 
     Private Sub btnSetInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetInfo.Click
         Dim ei As Integer
+        If cbId.SelectedIndex = -1 Then
+            OutLog(" !! prjid not set")
+            Exit Sub
+        End If
+        obj_info.Dispose()
         ' obj_info is replaced here, so the later get, state and delete calls use this new object.
         obj_info = New DshEngClass.DshPrj(id_list(cbId.SelectedIndex), 13)
         ei = set_prj_info()
@@ -154,6 +159,10 @@ Public Class formPRJ
 
     Private Sub btnGetInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetInfo.Click
         Dim ei As Integer
+        If cbId.SelectedIndex = -1 Then
+            OutLog(" !! prjid not set")
+            Exit Sub
+        End If
         ei = obj_info.get(id_list(cbId.SelectedIndex))
         OutLog(" obj_info.get() ei=" & ei.ToString)
         If ei < 0 Then Exit Sub
@@ -162,6 +171,10 @@ Public Class formPRJ
 
     Private Sub btnDelIno_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelIno.Click
         Dim ei As Integer
+        If cbId.SelectedIndex = -1 Then
+            OutLog(" !! prjid not set")
+            Exit Sub
+        End If
         ei = obj_info.delete(id_list(cbId.SelectedIndex))
         OutLog(" obj_info.delete() ei=" & ei.ToString)
         setup_list()
@@ -219,6 +232,10 @@ Public Class formPRJ
         state = System.Convert.ToInt32(cbStart.Text)
 
         ceid_count = 1
+        If cbCeid.SelectedIndex = -1 Then
+            OutLog(" !! ceid not set")
+            Return (-1)
+        End If
         ceid = ceid_list(cbCeid.SelectedIndex)
 
         mf = get_MF()
@@ -228,7 +245,10 @@ Public Class formPRJ
         ' Any value other than 14, including OTHERS (0), takes the carrier path.
         If mf <> 14 Then
             '' CARRIER
-            carid_count = System.Convert.ToInt32(txtCarCount.Text)
+            If Not Integer.TryParse(txtCarCount.Text, carid_count) Then
+                OutLog(" !! carrier count invalid")
+                Return (-1)
+            End If
             ' The selected carrier only has to exist. The IDs sent are the first carid_count items
             ' in list order. For example, a count of 2 sends items 0 and 1 whatever is selected.
             If cbCarid.SelectedIndex = -1 OrElse _
@@ -243,6 +263,10 @@ Public Class formPRJ
         Else
             '' MATERIAL
             mid_count = System.Convert.ToInt32(txtMidCount.Text)
+            If mid_count > cbMid.Items.Count Then
+                OutLog(" !! material count invalid")
+                Return (-1)
+            End If
             ' Takes MID-0 up to MID-(mid_count-1) from the 25 entries built in setup_state_list.
             For i = 0 To mid_count - 1
                 mid_list(i) = cbMid.Items(i).ToString
