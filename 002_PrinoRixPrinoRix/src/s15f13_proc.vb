@@ -51,6 +51,8 @@ Class s15f13_proc
 			Dim res As New DshEngClass.DshS15F14Response
 
 			res.response(trid, set_res)
+			res.Dispose()
+			set_res.Dispose()
 
 			If code = 0 Then
 				st = DshWpInfo.get_proc_state()
@@ -76,6 +78,9 @@ Class s15f13_proc
 			Dim res As New DshEngClass.DshS15F14Response
 
 			res.response(trid, set_res)
+			res.Dispose()
+			set_res.Dispose()
 		End If
+		rcp.Dispose()
 	End Sub
 End Class
