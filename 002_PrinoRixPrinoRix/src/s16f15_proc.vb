@@ -63,5 +63,7 @@ Class s16f15_proc
 		Dim res As New DshEngClass.DshS16F16Response
 
 		res.response(trid, set_res)
+		res.Dispose()
+		set_res.Dispose()
 	End Sub
 End Class
