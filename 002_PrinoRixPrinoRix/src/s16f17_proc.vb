@@ -79,6 +79,7 @@ Friend Class s16f17_proc
         For j = 0 To del_prj_count - 1
           rsp.prjid = rsp.prjid + status_list(j)
         Next
+        rsp.Dispose()
 
       Else
         '全データ消去
