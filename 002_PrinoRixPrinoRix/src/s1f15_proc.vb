@@ -28,6 +28,7 @@ Friend Class s1f15_proc
     errcode = formAckSet.get_ack_data(0)
     rsp = New DshEngClass.DshS1F16Response
     rsp.response(trid, errcode)
+    rsp.Dispose()
 
   End Sub
   '-------------------------------------------}
