@@ -28,6 +28,7 @@ Friend Class s1f17_proc
     errcode = formAckSet.get_ack_data(1)
     rsp = New DshEngClass.DshS1F18Response
     rsp.response(trid, errcode)
+    rsp.Dispose()
 
   End Sub
 
