@@ -25,12 +25,14 @@ Friend Class s2f41_proc
 
     OutLog(" decode_s2f41() = " + ret.ToString)
 
-    Dim rsp As New DshEngClass.DshRCmdRsp(ack)
     Dim rsp2 As DshEngClass.DshS2F42Response
 
     If ret < 0 Then
       err_count = 1
+      ack = 3
     End If
+
+    Dim rsp As New DshEngClass.DshRCmdRsp(ack)
 
     'ack code
     Dim i As Integer

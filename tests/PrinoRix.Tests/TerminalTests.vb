@@ -206,8 +206,8 @@ Public Class TerminalTests
     <InlineData("S10F3 W <L <U4 1> <A ""x"">>", "S10F4 <B 1>", " !! S10F3 decode error")>
     <InlineData("S10F5 W <L <B 1> <A ""x"">>", "S10F6 <B 1>", " !! S10F5 decode error")>
     <InlineData("S10F5 W <L <B 1> <L <A ""x""> <U1 2>>>", "S10F6 <B 1>", " !! S10F5 decode error")>
-    <InlineData("S2F41 W <L <A ""TOOSHORT""> <L>>", "S2F42 <L <B 0> <L <L <A ""?????""> <B 1>>>>", " decode_s2f41() = -1")>
-    <InlineData("S2F41 W <L <A ""START_LOT""> <L <A ""a""> <A ""b""> <A ""c""> <A ""d""> <A ""e""> <A ""f""> <L <L <A ""w"">>>>>", "S2F42 <L <B 0> <L <L <A ""?????""> <B 1>>>>", " decode_s2f41() = -1")>
+    <InlineData("S2F41 W <L <A ""TOOSHORT""> <L>>", "S2F42 <L <B 3> <L <L <A ""?????""> <B 1>>>>", " decode_s2f41() = -1")>
+    <InlineData("S2F41 W <L <A ""START_LOT""> <L <A ""a""> <A ""b""> <A ""c""> <A ""d""> <A ""e""> <A ""f""> <L <L <A ""w"">>>>>", "S2F42 <L <B 3> <L <L <A ""?????""> <B 1>>>>", " decode_s2f41() = -1")>
     <InlineData("S2F49 W <L <U4 1 2> <A ""O""> <A ""R""> <L>>", "S2F50 <L <B 5> <L>>", " !! S2F49 decode error")>
     <InlineData("S2F49 W <L <U4 1> <A ""O""> <A ""R""> <L <L <A ""P""> <L <U1 1> <L>>>>>", "S2F50 <L <B 5> <L>>", " !! S2F49 decode error")>
     <InlineData("S2F49 W <L <U4 1> <A ""O""> <A ""R""> <L <L <A ""P""> <L <L <A ""N""> <U1 1>> <U1 2>>>>>", "S2F50 <L <B 5> <L>>", " !! S2F49 decode error")>
