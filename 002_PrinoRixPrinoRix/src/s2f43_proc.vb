@@ -41,15 +41,15 @@ Friend Class s2f43_proc
       rsp = New DshEngClass.DshSpoolRsp(err_code)
       If err_code <> 0 Then
         'spooling
-        restran_data = New DshEngClass.DshSpoolRspUnit
-        restran_data.strack = 1
         For i_list = 0 To ss.count - 1
+          restran_data = New DshEngClass.DshSpoolRspUnit
+          restran_data.strack = 1
           restran_data.stream = ss.list(i_list).stream
           For j_func = 0 To ss.list(i_list).count - 1
             restran_data.func += ss.list(i_list).func_list(j_func)
           Next
+          rsp.add(restran_data)
         Next
-        rsp.add(restran_data)
       End If
 
     Else

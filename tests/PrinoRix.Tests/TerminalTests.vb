@@ -118,7 +118,7 @@ Public Class TerminalTests
 
     <Theory>
     <InlineData(0, "<L <B 0> <L>>")>
-    <InlineData(2, "<L <B 2> <L <L <U1 6> <B 1> <L>>>>")>
+    <InlineData(2, "<L <B 2> <L <L <U1 5> <B 1> <L>> <L <U1 6> <B 1> <L>>>>")>
     Public Sub A_host_spool_request_sets_the_streams_the_spool_window_shows(ByVal ack As Integer, ByVal reply As String)
         Dim p As Prog = Prog.Engine()
         SetAck(4, ack)
