@@ -54,6 +54,7 @@ Friend Class s3f27_proc
           Next
 
         End If
+        scs.Dispose()
 
         If Not (DshWpInfo.wp_monitor Is Nothing) Then
           Call WinAPI.SendMessage(DshWpInfo.wp_monitor.Handle, wm_msg.WM_access, access_mode, 0)
@@ -85,6 +86,9 @@ Friend Class s3f27_proc
 
     rsp2 = New DshEngClass.DshS3F28Response
     rsp2.response(trid, rsp)
+    rsp2.Dispose()
+    rsp.Dispose()
+    info.Dispose()
 
   End Sub
   '-------------------------------------------}
