@@ -19,7 +19,7 @@ Public Class wp_func
             End If
             System.Threading.Thread.Sleep(10)
         End While
-        If (abort_flag <> 0) Then
+        If (q_data = IntPtr.Zero) Then
             Return -1
         End If
 
