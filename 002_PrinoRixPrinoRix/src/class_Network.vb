@@ -26,8 +26,6 @@ Friend Class class_Network
 
         If (ls > 0) Then ReDim ip_list(ls - 1)
         For n As Integer = 0 To ls - 1
-            Dim ipad As IPAddress
-            ipad = ip_ar(n)
             If ip_ar(n).AddressFamily = AddressFamily.InterNetwork Then
                 ip_list(ip_count) = ip_ar(n).ToString
                 ip_count = ip_count + 1

@@ -44,13 +44,13 @@ Friend Class disp_spool
 
 
         For i As Integer = 0 To info.count - 1
-            Dim stream As Integer = CType(info.list(i), DshEngClass.DshSpoolUnit).stream
+            Dim stream As Integer = info.list(i).stream
             OutLog("      stream  = S" + stream.ToString)
             OutLog("      strack  = " + info.list(i).strack.ToString)
-            OutLog("      f count = " + CType(info.list(i), DshEngClass.DshSpoolUnit).count.ToString)
-            For k As Integer = 0 To CType(info.list(i), DshEngClass.DshSpoolUnit).count - 1
+            OutLog("      f count = " + info.list(i).count.ToString)
+            For k As Integer = 0 To info.list(i).count - 1
                 OutLog("      " + k.ToString + "S" + stream.ToString + "F" + _
-                    CType(info.list(i), DshEngClass.DshSpoolUnit).func_list(k).ToString)
+                    info.list(i).func_list(k).ToString)
             Next
         Next
 

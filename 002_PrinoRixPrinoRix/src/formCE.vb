@@ -263,7 +263,7 @@ Public Partial Class formCE
         OutLog("    ei = " + ei.ToString())
 
         If (ei = 0) Then
-            disp_send_result(CUInt(ceid))
+            disp_send_result(ceid)
             s6f11_count = s6f11_count + 1
             ' The worker thread and the callback do not touch controls. Message 3005 refreshes
             ' txtCount and 3006 advances cbCeid, and both are handled in WndProc on the form's
@@ -285,7 +285,7 @@ Public Partial Class formCE
                                         ByVal upara As UInteger) As Integer
         OutLog("  ! S6F11 send Callback() end_status = " + end_status.ToString() + vbCrLf)
         If (end_status = 0) Then
-            disp_send_result(CUInt(ceid))
+            disp_send_result(ceid)
             s6f11_count = s6f11_count + 1
             SendMessage(formCE.h_CE, wm_msg.WM_s6f11_count, 0, 0)
             If (s6f11_loop_flag = 1) Then

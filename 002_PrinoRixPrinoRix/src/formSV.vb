@@ -88,7 +88,7 @@ Public Class formSV
     Private Sub btnGetList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetList.Click
         OutLog("----- SVID List -----")
 
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         ' This refills the arrays but does not rebuild the combo box, so the combo keeps the names
         ' read at load.
         Dim count As Integer = sv_class.get_id_list(id_list, name_list, MAX_ID)
@@ -100,12 +100,12 @@ Public Class formSV
     End Sub
 
     Private Sub btnGetAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetAll.Click
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         Call disp_v_info.disp_DshSV(sv_class)
     End Sub
 
     Private Sub btnGetName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetName.Click
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         If sv_class.valid = False Then
             Return
         End If
@@ -113,7 +113,7 @@ Public Class formSV
     End Sub
 
     Private Sub btnSetVal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetVal.Click
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         If sv_class.valid = False Then
             Return
         End If
@@ -132,7 +132,7 @@ Public Class formSV
     End Sub
 
     Private Sub btnGetVal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetVal.Click
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         If sv_class.valid = False Then
             Return
         End If
@@ -248,7 +248,7 @@ Public Class formSV
     End Sub
 
     Private Sub btnGetNominal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetNominal.Click
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         Call sv_class.set_id(id)
         If sv_class.valid = False Then
             Return
@@ -258,7 +258,7 @@ Public Class formSV
     End Sub
 
     Private Sub btnGetMin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetMin.Click
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         If sv_class.valid = False Then
             Return
         End If
@@ -267,7 +267,7 @@ Public Class formSV
     End Sub
 
     Private Sub btnGetMax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetMax.Click
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         If sv_class.valid = False Then
             Return
         End If
@@ -276,7 +276,7 @@ Public Class formSV
     End Sub
 
     Private Sub btnGetFormat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetFormat.Click
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         Call sv_class.set_id(id)
         If sv_class.valid = False Then
             Return
@@ -286,7 +286,7 @@ Public Class formSV
     End Sub
 
     Private Sub btnGetArraySize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetArraySize.Click
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         If sv_class.valid = False Then
             Return
         End If
@@ -294,7 +294,7 @@ Public Class formSV
     End Sub
 
     Private Sub btnCheckVal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheckVal.Click
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         If sv_class.valid = False Then
             Return
         End If
@@ -317,7 +317,7 @@ Public Class formSV
     End Sub
 
     Private Sub btnGetUnits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetUnits.Click
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         If sv_class.valid = False Then
             Return
         End If
@@ -329,7 +329,7 @@ Public Class formSV
     End Sub
 
     Private Sub refresh_val()
-        Dim id As UInteger = CUInt(Me.get_id())
+        Dim id As UInteger = Me.get_id()
         If id = UNDEFID Then
             Return
         End If

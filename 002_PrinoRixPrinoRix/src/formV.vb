@@ -313,7 +313,7 @@ Public Class formV
             OutLog(" !! id error")
         End If
         ' The buffer is released only after check_value has used it.
-        FreeCoTaskMem(CType(ptr, IntPtr))
+        FreeCoTaskMem(ptr)
     End Sub
 
     Private Sub btnGetUnits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetUnits.Click
