@@ -1201,11 +1201,8 @@ namespace DshEngClass
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstId", CharSet = CharSet.Ansi)]
         public static extern int EngGetSubstId(int index, byte[] substid);
 
-        /// <summary>
-        /// substid is a String here, so it is an ANSI input copy only.
-        /// </summary>
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstId", CharSet = CharSet.Ansi)]
-        public static extern int EngGetSubstId(int index, String substid);
+        public static extern int EngGetSubstId(int index, System.Text.StringBuilder substid);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstIdIndex", CharSet = CharSet.Ansi)]
         public static extern int EngGetSubstIdIndex(byte[] substid, ref int index);
@@ -1261,12 +1258,8 @@ namespace DshEngClass
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstLotId", CharSet = CharSet.Ansi)]
         public static extern int EngGetSubstLotId(byte[] substid, byte[] lotid);
 
-        /// <summary>
-        /// lotid is passed as a String, so any text the engine writes is not reflected back into
-        /// the managed string.
-        /// </summary>
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstLotId", CharSet = CharSet.Ansi)]
-        public static extern int EngGetSubstLotId(String substid, String lotid);
+        public static extern int EngGetSubstLotId(String substid, System.Text.StringBuilder lotid);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstLotIdX", CharSet = CharSet.Ansi)]
         public static extern int EngGetSubstLotIdX(int index, byte[] lotid);
@@ -1284,7 +1277,7 @@ namespace DshEngClass
         public static extern int EngGetSubstLocId(byte[] substid, byte[] location);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstLocId", CharSet = CharSet.Ansi)]
-        public static extern int EngGetSubstLocId(String substid, String location);
+        public static extern int EngGetSubstLocId(String substid, System.Text.StringBuilder location);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstLocIdX", CharSet = CharSet.Ansi)]
         public static extern int EngGetSubstLocIdX(int index, byte[] location);
@@ -1302,7 +1295,7 @@ namespace DshEngClass
         public static extern int EngGetSubstSource(byte[] substid, byte[] source);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstSource", CharSet = CharSet.Ansi)]
-        public static extern int EngGetSubstSource(String substid, String source);
+        public static extern int EngGetSubstSource(String substid, System.Text.StringBuilder source);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstSourceX", CharSet = CharSet.Ansi)]
         public static extern int EngGetSubstSourceX(int index, byte[] source);
@@ -1320,7 +1313,7 @@ namespace DshEngClass
         public static extern int EngGetSubstDestination(byte[] substid, byte[] dest);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstDestination", CharSet = CharSet.Ansi)]
-        public static extern int EngGetSubstDestination(String substid, String dest);
+        public static extern int EngGetSubstDestination(String substid, System.Text.StringBuilder dest);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstDestinationX", CharSet = CharSet.Ansi)]
         public static extern int EngGetSubstDestinationX(int index, byte[] dest);
@@ -1338,7 +1331,7 @@ namespace DshEngClass
         public static extern int EngGetSubstBatchLocId(byte[] substid, byte[] blocid);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstBatchLocId", CharSet = CharSet.Ansi)]
-        public static extern int EngGetSubstBatchLocId(String substid, String blocid);
+        public static extern int EngGetSubstBatchLocId(String substid, System.Text.StringBuilder blocid);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstBatchLocIdX", CharSet = CharSet.Ansi)]
         public static extern int EngGetSubstBatchLocIdX(int index, byte[] blocid);
@@ -1356,7 +1349,7 @@ namespace DshEngClass
         public static extern int EngGetSubstPosInBatch(byte[] substid, byte[] posid);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstPosInBatch", CharSet = CharSet.Ansi)]
-        public static extern int EngGetSubstPosInBatch(String substid, String posid);
+        public static extern int EngGetSubstPosInBatch(String substid, System.Text.StringBuilder posid);
 
         [DllImport("dsheng4-64.dll", EntryPoint = "EngGetSubstPosInBatchX", CharSet = CharSet.Ansi)]
         public static extern int EngGetSubstPosInBatchX(int index, byte[] posid);

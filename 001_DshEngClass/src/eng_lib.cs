@@ -1397,12 +1397,8 @@ namespace DshEngClass
         [ DllImport("dsheng4-64.dll", CharSet=CharSet.Ansi) ]
         public static extern int DshCopyTPORTG_INFO( ref TPORTG_INFO dinfo, ref TPORTG_INFO sinfo );
 
-        /// <summary>
-        /// The third argument here is an int ptn, while the string overload below passes a group
-        /// name in that position. Keep the two as they are bound.
-        /// </summary>
         [ DllImport("dsheng4-64.dll", CharSet=CharSet.Ansi) ]
-        public static extern void DshInitTPORTG_INFO( ref TPORTG_INFO info,byte[] paction, int ptn, int para_count );
+        public static extern void DshInitTPORTG_INFO( ref TPORTG_INFO info,byte[] paction, byte[] group_name, int para_count );
 
         /// <summary>
         /// The string form, which takes the group name as text.
@@ -1410,11 +1406,8 @@ namespace DshEngClass
         [ DllImport("dsheng4-64.dll", CharSet=CharSet.Ansi) ]
         public static extern void DshInitTPORTG_INFO( ref TPORTG_INFO info,string paction, string group_name, int para_count );
 
-        /// <summary>
-        /// This overload passes pval as a single byte by value.
-        /// </summary>
         [ DllImport("dsheng4-64.dll", CharSet=CharSet.Ansi) ]
-        public static extern int DshAddTPORTG_INFO( ref TPORTG_INFO info, byte[] pname, int fmt, int asize, byte pval );
+        public static extern int DshAddTPORTG_INFO( ref TPORTG_INFO info, byte[] pname, int fmt, int asize, byte[] pval );
 
         /// <summary>
         /// Appends a named parameter whose value sits in unmanaged memory.
@@ -4464,7 +4457,7 @@ namespace DshEngClass
         public static extern bool ResetEvent( IntPtr hevent );
 
         [DllImport("kernel32.dll")]
-        public static extern uint WaitForSingleObject( IntPtr h, ulong t );
+        public static extern uint WaitForSingleObject( IntPtr h, uint t );
 
         /// <summary>
         /// Releases a mutex owned by the calling thread.

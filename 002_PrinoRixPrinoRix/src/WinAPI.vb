@@ -55,7 +55,7 @@ Public Class WinAPI
       (ByVal hevent As IntPtr) As Boolean
     End Function
     <System.Runtime.InteropServices.DllImport("kernel32.dll")> Public Shared Function WaitForSingleObject _
-       (ByVal h As IntPtr, ByVal t As UInt64) As UInt32
+       (ByVal h As IntPtr, ByVal t As UInt32) As UInt32
     End Function
     <System.Runtime.InteropServices.DllImport("kernel32.dll")> Public Shared Sub ReleaseMutex _
        (ByVal h As IntPtr)

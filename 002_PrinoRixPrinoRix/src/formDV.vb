@@ -64,6 +64,9 @@ Partial Public Class formDV
     DshLog.log(str & Chr(13) & Chr(10))
   End Sub
   Private Function get_id() As UInt32
+    If cbId.SelectedIndex < 0 Then
+      Return UNDEFID
+    End If
     Dim id As UInt32 = id_list(cbId.SelectedIndex)
     dv_class.set_id(id)
     ' Callers test dv_class.valid again rather than the return value. The ID set here stays on

@@ -69,6 +69,9 @@ Public Class formEC
     ''' </summary>
     Private Function get_id() As UInt32
         Dim id As UInt32
+        If cbId.SelectedIndex < 0 Then
+            Return UNDEFID
+        End If
 
         id = id_list(cbId.SelectedIndex)
         ec_class.set_id(id)

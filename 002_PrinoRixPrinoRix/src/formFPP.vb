@@ -112,6 +112,9 @@ Partial Public Class formFPP
     Private Sub btnSetInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetInfo.Click
         ' cbId.SelectedIndex indexes id_list directly. This relies on setup_list adding combo
         ' items in id_list order.
+        If cbId.SelectedIndex < 0 Then
+            Return
+        End If
         fpp_class.id = id_list(cbId.SelectedIndex)
         Dim i As Integer = set_fppinfo()
         ' A nonzero result from set_fppinfo returns before set(), so the stored record is left
@@ -154,6 +157,9 @@ Partial Public Class formFPP
 
     ' ----- Get FPP information from the local -----
     Private Sub btnGetInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetInfo.Click
+        If cbId.SelectedIndex < 0 Then
+            Return
+        End If
         Dim i As Integer = fpp_class.get(id_list(cbId.SelectedIndex))
         OutLog("  fpp_class.get() ei=" + i.ToString())
         If (i >= 0) Then
@@ -164,6 +170,9 @@ Partial Public Class formFPP
 
     ' ----- Delete FPP information on the local -----
     Private Sub btnDelIno_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelIno.Click
+        If cbId.SelectedIndex < 0 Then
+            Return
+        End If
         Dim i As Integer = fpp_class.delete(id_list(cbId.SelectedIndex))
         OutLog("  fpp_class.delete() ei=" + i.ToString())
         setup_list()
@@ -172,7 +181,12 @@ Partial Public Class formFPP
     '-----  FPP state information set & get -----
     Private Sub btnSetState_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetState.Click
         'Set FPP state
-        fpp_class.state = Convert.ToInt32(txtState.Text)
+        Dim st As Integer
+        If Not Integer.TryParse(txtState.Text, st) Then
+            OutLog("  !! state is not a number")
+            Return
+        End If
+        fpp_class.state = st
     End Sub
     Private Sub btnGetState_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetState.Click
         'Get current state

@@ -147,9 +147,14 @@ Partial Public Class formPP
 		If pp_id = "" Then
 			Exit Sub
 		End If
-		' txtState must hold a whole number in Int32 range, or Convert.ToInt32 throws. The new
-		' state is applied to pp_class without logging anything.
-		pp_class.state = Convert.ToInt32(txtState.Text)
+		' A whole number in Int32 range is applied to pp_class without logging anything; other text
+		' is refused.
+		Dim st As Integer
+		If Not Integer.TryParse(txtState.Text, st) Then
+			OutLog("  !! state is not a number")
+			Exit Sub
+		End If
+		pp_class.state = st
 	End Sub
 
 	Private Sub btnGetState_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetState.Click

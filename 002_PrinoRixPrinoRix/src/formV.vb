@@ -78,6 +78,9 @@ Public Class formV
     End Sub
     Private Function get_id() As UInteger
         Dim vid As UInteger
+        If cbId.SelectedIndex < 0 Then
+            Return UNDEFID
+        End If
         ' The combo index doubles as the index into id_list and name_list, because items were
         ' added in array order; sorting or reordering the combo would break that mapping.
         vid = id_list(cbId.SelectedIndex)

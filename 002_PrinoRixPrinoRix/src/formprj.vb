@@ -242,8 +242,8 @@ Public Class formPRJ
 
         carid_count = 0
         mid_count = 0
-        ' Any value other than 14, including OTHERS (0), takes the carrier path.
-        If mf <> 14 Then
+        ' Only CARRIER (13) takes the carrier path; MATERIAL (14) and OTHERS (0) send the MIDs.
+        If mf = 13 Then
             '' CARRIER
             If Not Integer.TryParse(txtCarCount.Text, carid_count) Then
                 OutLog(" !! carrier count invalid")

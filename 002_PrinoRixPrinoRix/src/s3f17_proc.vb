@@ -141,11 +141,13 @@ Friend Class s3f17_proc
 
       Dim svv As DshEngClass.DshSV
 
-      svv = New DshEngClass.DshSV(8207)
-      svv.set_value(info.list(poscon).content_map.lotid_list(0))
+      If ItemCount(info.list(poscon).content_map.subst_list) > 0 Then
+        svv = New DshEngClass.DshSV(8207)
+        svv.set_value(info.list(poscon).content_map.lotid_list(0))
 
-      svv = New DshEngClass.DshSV(8208)
-      svv.set_value(info.list(poscon).content_map.subst_list(0))
+        svv = New DshEngClass.DshSV(8208)
+        svv.set_value(info.list(poscon).content_map.subst_list(0))
+      End If
 
       Dim poscon2 As Integer
       'SVID_SV_Usage

@@ -115,6 +115,8 @@ Public Class CarrierTests
         Assert.Equal(0, w.get("W17-3"))
         Assert.Equal({"LOT2", "CAR17.3"}, {w.lot_id, w.location})
         Assert.Equal({"LOT1", "W17-1", "TEST", "LP1"}, {SV(8207), SV(8208), SV(8211), SV(8212)})
+        Assert.Contains("recv S3F18 <L <U1 0> <L>>", Prog.Host(0.5, S3F17("ProceedWithCarrier", "CAR17E", ContentMap())))
+        Assert.Equal(0, New DshEngClass.DshCar().get("CAR17E"))
         Dim f As formCAR = Open(Of formCAR)(p, "btnCar")
         Assert.Contains("CAR17", Prog.UI(Function() CType(Prog.Member(f, "cbId"), ComboBox).Items.Cast(Of String)().ToArray()))
         Prog.UI(Sub() f.Close())

@@ -33,6 +33,7 @@ Public Class JobTests
     <Theory>
     <InlineData(0, "txtCarCount")>
     <InlineData(1, "txtMidCount")>
+    <InlineData(2, "txtMidCount")>
     Public Sub The_PRJ_window_allocates_sets_reads_back_sets_the_state_of_and_deletes_a_process_job(ByVal mf As Integer, ByVal count As String)
         Dim p As Prog = Prog.Engine()
         Dim car As New DshEngClass.DshCar
@@ -64,7 +65,7 @@ Public Class JobTests
             Assert.True(Prog.WaitLog(" obj_info.get() ei=0", skip))
             Assert.True(Prog.WaitLog("    rcpid          = " & rcp, skip))
             Dim log As String = Prog.Log().Substring(skip)
-            Assert.Contains("    mf             = " & If(mf = 0, "13", "14"), log)
+            Assert.Contains("    mf             = " & {"13", "14", "0"}(mf), log)
             Assert.Contains(If(mf = 0, "    carid_count    = 2", "    mid_count      = 2"), log)
             Assert.Contains("0. " & m0, log)
             Assert.Contains("1. " & m1, log)

@@ -28,6 +28,9 @@ Public Class ProcessProgramTests
         Prog.Click(w, "btnSetState")
         Prog.Click(w, "btnGetState")
         Assert.True(Logged(" state = 3", skip))
+        Prog.SetText(w, "txtState", "x")
+        Prog.Click(w, "btnSetState")
+        Assert.True(Logged("  !! state is not a number", skip))
 
         Prog.Click(w, "btnDelIno")
         Assert.True(Logged(" pp_class.delete() ei = 0", skip))
@@ -90,6 +93,14 @@ Public Class ProcessProgramTests
         Prog.Click(w, "btnSetState")
         Prog.Click(w, "btnGetState")
         Assert.True(Logged(" state = 2", skip))
+        Prog.SetText(w, "txtState", "x")
+        Prog.Click(w, "btnSetState")
+        Assert.True(Logged("  !! state is not a number", skip))
+        Prog.SetIndex(w, "cbId", -1)                    ' no ID selected: the list buttons do nothing
+        For Each b As String In {"btnSetInfo", "btnGetInfo", "btnDelIno"}
+            Prog.Click(w, b)
+        Next
+        Prog.SetIndex(w, "cbId", Items(w).IndexOf("FPPT-1"))
         Prog.Click(w, "btnDelIno")
         Assert.True(Logged("  fpp_class.delete() ei=0", skip))
         Assert.DoesNotContain("FPPT-1", Items(w))

@@ -55,6 +55,8 @@ Public Class VariableTests
                                      "max   = " & max, "min   = " & min, "units = " & units}
                 Assert.Contains(s, all)
             Next
+            Prog.SetIndex(f, "cbId", -1)                    ' no item selected, as when the engine lists none
+            Press(f, "btnGetName")
         Finally
             Prog.Click(f, "btnQuit")
         End Try
